@@ -6,10 +6,6 @@ Imports VGA_SW.modDefaultRegisters
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Public Declare Function GetUserName Lib "advapi32.dll" _
-Alias "GetUserNameA" (ByVal lpBuffer As String, _
-      ByRef nsize As Integer) As Integer
-
     Private Sub frmMain_unLoad(ByVal sender As Object, ByVal e As EventArgs) Handles Me.FormClosed
         End
     End Sub
@@ -82,8 +78,7 @@ Alias "GetUserNameA" (ByVal lpBuffer As String, _
         txtCurrentBaudRate.Text = BaudRate
     End Sub
     Private Sub ClearRegisterNames()
-        ' This overwrites the shared count (47 after setup), and only labels 0 to 30 are reset.
-        RegistersCount = 30
+        ' Every label of the panel is reset, 0 to RegistersCount (47 after setup).
         For i = 0 To RegistersCount
             lblArray(i).Text = ""
             If (i < 16) Then
@@ -447,10 +442,10 @@ Alias "GetUserNameA" (ByVal lpBuffer As String, _
                 Msgs.Text = Msgs.Text & i & " : " & Hex(result) & vbCrLf
             End If
             If (i = 130) Then
-                Msgs.Text = Msgs.Text & i & " Month:" & Hex2Dec(result) & vbCrLf
+                Msgs.Text = Msgs.Text & i & " Month:" & result & vbCrLf
             End If
             If (i = 131) Then
-                Msgs.Text = Msgs.Text & i & " DAY:" & Hex2Dec(result) & vbCrLf
+                Msgs.Text = Msgs.Text & i & " DAY:" & result & vbCrLf
             End If
             If (i = 132) Then
                 Msgs.Text = Msgs.Text & i & " YEAR:" & result & vbCrLf

@@ -260,7 +260,7 @@ Partial Public Class frmMain
         WriteBuffer(1) = &H57
         WriteBuffer(2) = &H31
         WriteBuffer(3) = 131 'b*D*R
-        WriteBuffer(4) = Day(Today())
+        WriteBuffer(4) = DateAndTime.Day(Today())
         WriteBuffer(5) = 0
         WriteBuffer(6) = 0
         WriteBuffer(7) = 10

@@ -971,8 +971,7 @@ Partial Public Class frmMain
     IF (IsProductSelected() = FALSE) THEN EXIT SUB
     SetDefaultRegisterValues(DUT)
     DIM i AS INTEGER
-    ' Always fills indices 0-57, whatever DUTRegistersCount is for the selected product.
-    FOR i = 0 TO 57
+    FOR i = 0 TO DUTRegistersCount
       txtBoxArray(i).Text = DefaultRegs(i)
       Application.DoEvents()
     NEXT i

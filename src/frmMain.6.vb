@@ -4,8 +4,6 @@ Imports System.Threading
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Delegate Sub SetTextCallback(ByVal [text] As String) 'Added to support cross threading
-
     Private Sub writeProgram()
         Dim done As Boolean
         Dim i As Long

@@ -1,0 +1,70 @@
+Imports System.Reflection
+
+''' <summary>
+''' frmMain as a user has it: created and shown on the test's thread, the board's port chosen.
+''' A WinForms Timer answers its message boxes (under Mono each is a form in Application.OpenForms)
+''' and keeps their texts, and types HexFile into the Program button's file dialog.
+''' </summary>
+Friend Class Window
+    Friend Shared ReadOnly DefaultsFile As String = IO.Path.Combine(Application.StartupPath, "VGA.txt")
+    Friend ReadOnly Main As frmMain
+    Friend ReadOnly Messages As New List(Of String)
+    ''' <summary>The button that answers a Yes/No message.</summary>
+    Friend Reply As String = "Yes"
+    Friend HexFile As String
+    Private ReadOnly Answered As New HashSet(Of Form)
+    Private WithEvents Answerer As New Timer With {.Interval = 50}
+
+    Friend Sub New(Optional ByVal choosePort As Boolean = True)
+        Answerer.Start()
+        Main = New frmMain()
+        Main.Show()
+        Pump()
+        If choosePort Then
+            Main.cmbPort.SelectedIndex = 0
+            Pump()
+        End If
+    End Sub
+
+    ''' <summary>Lets the window handle what is pending, as an idle window would.</summary>
+    Friend Shared Sub Pump(Optional ByVal ms As Integer = 100)
+        Dim Until As Date = Date.Now.AddMilliseconds(ms)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Loop While Date.Now < Until
+    End Sub
+
+    Friend Shared Function Boxes(ByVal panel As Panel) As String()
+        Return panel.Controls.OfType(Of TextBox)().Select(Function(b) b.Text).ToArray()
+    End Function
+
+    Friend Shared Function Labels(ByVal panel As Panel) As String()
+        Return panel.Controls.OfType(Of Label)().Select(Function(l) l.Text).ToArray()
+    End Function
+
+    Friend Shared Sub SetBoxes(ByVal panel As Panel, ByVal ParamArray values As String())
+        Dim Found As TextBox() = panel.Controls.OfType(Of TextBox)().ToArray()
+        For i As Integer = 0 To values.Length - 1
+            Found(i).Text = values(i)
+        Next
+    End Sub
+
+    Private Shared Function Field(ByVal owner As Object, ByVal name As String) As Object
+        Return owner.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner)
+    End Function
+
+    Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs) Handles Answerer.Tick
+        For Each Shown As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If Shown.GetType().Name = "MessageBoxForm" AndAlso Shown.Visible AndAlso Answered.Add(Shown) Then
+                Messages.Add(CStr(Field(Shown, "msgbox_text")))
+                Shown.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK" OrElse b.Text = Reply).PerformClick()
+            End If
+        Next
+        If HexFile IsNot Nothing AndAlso CType(Field(Main.OpenFileDialog1, "form"), Form).Visible Then
+            CType(Field(Main.OpenFileDialog1, "fileNameComboBox"), ComboBox).Text = HexFile
+            HexFile = Nothing
+            CType(Field(Main.OpenFileDialog1, "openSaveButton"), Button).PerformClick()
+        End If
+    End Sub
+End Class
