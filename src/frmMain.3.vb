@@ -217,7 +217,7 @@ Partial Public Class frmMain
             WriteBuffer(0) = &H43
             WriteBuffer(1) = &H57
             WriteBuffer(2) = &H31
-            WriteBuffer(3) = i 'as there are 5 bytes from beginning
+            WriteBuffer(3) = i + 1 'the low byte follows the high byte
             WriteBuffer(4) = result_Low
             WriteBuffer(5) = 0
             WriteBuffer(6) = 0

@@ -183,7 +183,7 @@ Partial Public Class frmMain
         If AccessingSerialPort Then Exit Sub
 
         If IsProductSelected() = 0 Then Exit Sub
-        lBRT = scrlBRT2.Value
+        lBRT = e.NewValue
         AccessingSerialPort = True
         Select Case DUT
             Case "REV2"
@@ -228,7 +228,7 @@ Partial Public Class frmMain
 
         If IsProductSelected() = 0 Then Exit Sub
 
-        lVCOM = scrlBRT1.Value
+        lVCOM = e.NewValue
         AccessingSerialPort = True
 
         Select Case DUT

@@ -15,7 +15,12 @@ Friend Class Window
     Private ReadOnly Answered As New HashSet(Of Form)
     Private WithEvents Answerer As New Timer With {.Interval = 50}
 
+    ''' <summary>The window of the test that runs; the windows of earlier tests answer nothing.</summary>
+    Private Shared Latest As Window
+
     Friend Sub New(Optional ByVal choosePort As Boolean = True)
+        If Latest IsNot Nothing Then Latest.Answerer.Stop()
+        Latest = Me
         Answerer.Start()
         Main = New frmMain()
         Main.Show()
@@ -24,6 +29,11 @@ Friend Class Window
             Main.cmbPort.SelectedIndex = 0
             Pump()
         End If
+    End Sub
+
+    Friend Sub ShowTab(ByVal page As TabPage)
+        Main.tabRegisters.SelectedTab = page
+        Pump()
     End Sub
 
     ''' <summary>Lets the window handle what is pending, as an idle window would.</summary>
@@ -50,21 +60,29 @@ Friend Class Window
         Next
     End Sub
 
-    Private Shared Function Field(ByVal owner As Object, ByVal name As String) As Object
-        Return owner.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner)
+    ''' <summary>A click on the slider's right arrow.</summary>
+    Friend Shared Sub SmallIncrement(ByVal slider As ScrollBar)
+        GetType(ScrollBar).GetMethod("SmallIncrement", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(slider, Nothing)
+        Pump()
+    End Sub
+
+    Private Shared Function Field(ByVal owner As Object, ByVal name As String, Optional ByVal declaring As Type = Nothing) As Object
+        Return If(declaring, owner.GetType()).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner)
     End Function
 
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs) Handles Answerer.Tick
         For Each Shown As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-            If Shown.GetType().Name = "MessageBoxForm" AndAlso Shown.Visible AndAlso Answered.Add(Shown) Then
+            ' Its buttons come once the box is laid out.
+            Dim Choice As Button = Shown.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "OK" OrElse b.Text = Reply)
+            If Shown.GetType().Name = "MessageBoxForm" AndAlso Choice IsNot Nothing AndAlso Answered.Add(Shown) Then
                 Messages.Add(CStr(Field(Shown, "msgbox_text")))
-                Shown.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK" OrElse b.Text = Reply).PerformClick()
+                Choice.PerformClick()
             End If
         Next
-        If HexFile IsNot Nothing AndAlso CType(Field(Main.OpenFileDialog1, "form"), Form).Visible Then
-            CType(Field(Main.OpenFileDialog1, "fileNameComboBox"), ComboBox).Text = HexFile
+        If HexFile IsNot Nothing AndAlso CType(Field(Main.OpenFileDialog1, "form", GetType(FileDialog)), Form).Visible Then
+            CType(Field(Main.OpenFileDialog1, "fileNameComboBox", GetType(FileDialog)), ComboBox).Text = HexFile
             HexFile = Nothing
-            CType(Field(Main.OpenFileDialog1, "openSaveButton"), Button).PerformClick()
+            CType(Field(Main.OpenFileDialog1, "openSaveButton", GetType(FileDialog)), Button).PerformClick()
         End If
     End Sub
 End Class

@@ -1,0 +1,62 @@
+Public Class BootLoaderTests
+    Private Shared Function TempFile(ByVal extension As String, ByVal ParamArray lines As String()) As String
+        Dim Name As String = IO.Path.ChangeExtension(IO.Path.GetTempFileName(), extension)
+        IO.File.WriteAllLines(Name, lines)
+        Return Name
+    End Function
+
+    <Fact>
+    Public Sub FirmwareVersion_ShowsTheVersionByteAsHighDotLow()
+        Dim W As New Window()
+        W.Main.FWverBtn.PerformClick()
+
+        Assert.Equal("1.0", W.Main.FWver.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Program_WritesEachBlockThatHoldsDataIntoFlash()
+        Dim W As New Window()
+        W.ShowTab(W.Main.TabPage3)
+        Dim HexFile As String = TempFile(".hex", ":04010000DEADBEEFC3", ":00000001FF")
+        W.HexFile = HexFile
+        W.Main.Program.PerformClick()
+
+        Assert.Equal(HexFile, W.Main.ProgramFileTextBox.Text)
+        Assert.EndsWith("Write OK Finished." & vbCrLf, W.Main.Msgs.Text)
+        Assert.Equal(New Byte() {&HDE, &HAD, &HBE, &HEF, &HFF}, DriveBoard.Current.Flash.Skip(&H100).Take(5))
+    End Sub
+
+    <Fact>
+    Public Sub Program_WithoutAPort_AsksForOne()
+        Dim W As New Window(choosePort:=False)
+        W.ShowTab(W.Main.TabPage3)
+        W.Main.Program.PerformClick()
+        Window.Pump()
+
+        Assert.Equal("Select a Comm Port First.", W.Messages.Last())
+    End Sub
+
+    <Fact>
+    Public Sub Program_OfAFileThatIsNotHex_SaysInvalidFile()
+        Dim W As New Window()
+        W.ShowTab(W.Main.TabPage3)
+        W.HexFile = TempFile(".txt", ":04010000DEADBEEFC3")
+        W.Main.Program.PerformClick()
+        Window.Pump()
+
+        Assert.Equal("Invalid file", W.Messages.Last())
+        Assert.Equal("", W.Main.ProgramFileTextBox.Text)
+    End Sub
+
+    <Fact>
+    Public Sub LoadHexFile_PlacesDataRecordsAfterTheExtendedAddressAndStopsAtALineWithoutColon()
+        Dim W As New Window(choosePort:=False)
+        W.Main.LoadHexFile(TempFile(".hex", ":0201000012347F", ":020000040001F9", ":02000200ABCD84", "0103000055A7", ":0103100066A7"))
+
+        Assert.Equal(New Byte() {&H12, &H34}, W.Main.mem.Skip(&H100).Take(2))
+        ' The type-4 data "0001" is read with its bytes swapped: extend = 0100h.
+        Assert.Equal(New Byte() {&HAB, &HCD}, W.Main.mem.Skip(&H102).Take(2))
+        Assert.Equal("Error loading hex file", W.Messages.Last())
+        Assert.Equal(255, CInt(W.Main.mem(&H410)))
+    End Sub
+End Class
