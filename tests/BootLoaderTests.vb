@@ -1,6 +1,6 @@
 Public Class BootLoaderTests
     Private Shared Function TempFile(ByVal extension As String, ByVal ParamArray lines As String()) As String
-        Dim Name As String = IO.Path.ChangeExtension(IO.Path.GetTempFileName(), extension)
+        Dim Name As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & extension)
         IO.File.WriteAllLines(Name, lines)
         Return Name
     End Function
