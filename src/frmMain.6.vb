@@ -62,9 +62,8 @@ Partial Public Class frmMain
                     If i > 65535 Then
                         'all this is to compute the msb and lsb for 32k bytes.
                         lon = 25
-                        AddrByte = CByte(i - 65536)
-                        msb = CByte(Fix(AddrByte / 256))
-                        lsb = CByte(AddrByte - (msb * 256))
+                        msb = CByte(Fix((i - 65536) / 256))
+                        lsb = CByte(i - 65536 - (msb * 256))
                     ElseIf i > 255 Then
                         ' For example, i = &H1C0 (448) gives msb = 1 and lsb = 448 - 256 = 192
                         ' (&HC0).
@@ -265,9 +264,9 @@ Partial Public Class frmMain
                     Case 4  '          "Ext Lin Address"  'only interested in this for now
                         '                    10 dec = 16 hex -> this is a left nibble shift
                         If reclen <> 2 Then GoTo datahandler
-                        ' The two data bytes are swapped before parsing: the field "0001" gives
-                        ' "&h0100", so extend = 256.
-                        extend = CLng(Val("&h" + Strings.Mid(theline, 3, 2) + Strings.Mid(theline, 1, 2)))
+                        ' The two data bytes are the upper 16 bits of the address, high byte
+                        ' first: the field "0001" gives extend = &H10000.
+                        extend = CLng(Hex2Dec(LSet(theline, 4))) * &H10000
                     Case Else
 
                 End Select

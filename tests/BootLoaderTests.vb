@@ -17,13 +17,14 @@ Public Class BootLoaderTests
     Public Sub Program_WritesEachBlockThatHoldsDataIntoFlash()
         Dim W As New Window()
         W.ShowTab(W.Main.TabPage3)
-        Dim HexFile As String = TempFile(".hex", ":04010000DEADBEEFC3", ":00000001FF")
+        Dim HexFile As String = TempFile(".hex", ":04010000DEADBEEFC3", ":020000040001F9", ":021200007788ED", ":00000001FF")
         W.HexFile = HexFile
         W.Main.Program.PerformClick()
 
         Assert.Equal(HexFile, W.Main.ProgramFileTextBox.Text)
         Assert.EndsWith("Write OK Finished." & vbCrLf, W.Main.Msgs.Text)
         Assert.Equal(New Byte() {&HDE, &HAD, &HBE, &HEF, &HFF}, DriveBoard.Current.Flash.Skip(&H100).Take(5))
+        Assert.Equal(New Byte() {&H77, &H88, &HFF}, DriveBoard.Current.Flash.Skip(&H11200).Take(3))
     End Sub
 
     <Fact>
@@ -51,12 +52,13 @@ Public Class BootLoaderTests
     <Fact>
     Public Sub LoadHexFile_PlacesDataRecordsAfterTheExtendedAddressAndStopsAtALineWithoutColon()
         Dim W As New Window(choosePort:=False)
-        W.Main.LoadHexFile(TempFile(".hex", ":0201000012347F", ":020000040001F9", ":02000200ABCD84", "0103000055A7", ":0103100066A7"))
+        W.Main.LoadHexFile(TempFile(".hex", ":0201000012347F", ":020000040030CA", ":0100000055AA", ":020000040001F9", ":02000200ABCD84", "0103000055A7", ":0103100066A7"))
 
         Assert.Equal(New Byte() {&H12, &H34}, W.Main.mem.Skip(&H100).Take(2))
-        ' The type-4 data "0001" is read with its bytes swapped: extend = 0100h.
-        Assert.Equal(New Byte() {&HAB, &HCD}, W.Main.mem.Skip(&H102).Take(2))
+        Assert.Equal(New Byte() {&HAB, &HCD}, W.Main.mem.Skip(&H10002).Take(2))
         Assert.Equal("Error loading hex file", W.Messages.Last())
-        Assert.Equal(255, CInt(W.Main.mem(&H410)))
+        ' Nothing of the record at 300000h, nor of the lines after the one without ':', in the
+        ' 131071 bytes that LoadHexFile fills.
+        Assert.Equal(4, W.Main.mem.Take(131071).Count(Function(B) B <> 255))
     End Sub
 End Class
