@@ -316,10 +316,10 @@ Partial Public Class frmMain
                 lVCOM = Hex2Dec(txtBoxArray(20).Text)
                 lBRT = Hex2Dec(txtBoxArray(21).Text)
         End Select
-        ' Values go to the sliders only when VCOM is 0 to 179 and brightness is 0 to 254. Any
-        ' other reading leaves both sliders and both text boxes as they were, so an out-of-range
-        ' Value is never assigned to a scroll bar.
-        If lVCOM < 180 And lVCOM >= 0 And lBRT < 255 And lBRT >= 0 Then
+        ' Values go to the sliders only when VCOM is 0 to 179 and brightness is 0 to the DIMCTL
+        ' slider's maximum (127). Any other reading leaves both sliders and both text boxes as they
+        ' were, so an out-of-range Value is never assigned to a scroll bar.
+        If lVCOM < 180 And lVCOM >= 0 And lBRT <= scrlBRT2.Maximum And lBRT >= 0 Then
             scrlBRT1.Value = lVCOM
             If DUT = "REV2" Or DUT = "3D" Then
                 ' REV2 and 3D keep brightness inverted, as in the scroll handler. A register value

@@ -46,6 +46,15 @@ Public Class RegisterTests
         Assert.Equal({150, 20}, {W.Main.scrlBRT1.Value, W.Main.scrlBRT2.Value})
         Assert.Equal({"96", "14"}, Window.Boxes(W.Main.PanelRegisters).Skip(15).Take(2))
         Assert.Equal({"150", "20"}, {W.Main.txtBRT1.Text, W.Main.txtBRT2.Text})
+
+        ' A DIMCTL past its slider's maximum (127) leaves the sliders and the boxes beside them.
+        DriveBoard.Current.Registers(15) = 60
+        DriveBoard.Current.Registers(16) = 200
+        W.Main.btnReadBRT.PerformClick()
+
+        Assert.Equal({"3C", "C8"}, Window.Boxes(W.Main.PanelRegisters).Skip(15).Take(2))
+        Assert.Equal({150, 20}, {W.Main.scrlBRT1.Value, W.Main.scrlBRT2.Value})
+        Assert.Equal({"150", "20"}, {W.Main.txtBRT1.Text, W.Main.txtBRT2.Text})
     End Sub
 
     <Fact>
