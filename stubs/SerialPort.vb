@@ -69,8 +69,11 @@ Namespace Global.System.IO.Ports
                 BytesSinceAnswer += 1
                 Dim Answer As Byte() = Global.VGA_SW.DriveBoard.Current.Take(buffer(i))
                 If Answer IsNot Nothing Then
-                    ' The frame and the answer on the line at 10 bits a byte, and the board's own time.
-                    Dim LineMs As Double = (BytesSinceAnswer + Answer.Length) * 10000.0 / BaudRate + 25
+                    ' The frame and the answer on the line at 10 bits a byte, and the board's own time:
+                    ' 80 ms, so that a register's answer (about 100 ms) comes after frmMain's first
+                    ' DoEvents past Write (seen up to 62 ms here; an answer before it is lost) and well
+                    ' within ReadRegister's time-out (200 to 300 ms).
+                    Dim LineMs As Double = (BytesSinceAnswer + Answer.Length) * 10000.0 / BaudRate + 80
                     BytesSinceAnswer = 0
                     SyncLock Lines
                         Dim Due As Date = Date.Now.AddMilliseconds(LineMs)
