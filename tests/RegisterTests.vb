@@ -50,7 +50,6 @@ Public Class RegisterTests
         ' A DIMCTL past its slider's maximum (127) leaves the sliders and the boxes beside them.
         DriveBoard.Current.Registers(15) = 60
         DriveBoard.Current.Registers(16) = 200
-        Window.Pump()
         W.Main.btnReadBRT.PerformClick()
 
         Assert.Equal({"3C", "C8"}, Window.Boxes(W.Main.PanelRegisters).Skip(15).Take(2))
