@@ -893,10 +893,7 @@ Module modDefaultRegisters
     End Sub
 
     Public Sub SetDefaultLUT(ByVal Product As String)
-        ' This clears DefaultRegs, not DefaultLUT. Calling SetDefaultLUT after
-        ' SetDefaultRegisterValues turns values 0 to 30 back into "NA". DefaultLUT entries 0 to 8
-        ' are simply overwritten below.
-        ClearDefaultRegValues()
+        ' DefaultRegs are left as they are. DefaultLUT entries 0 to 8 are simply overwritten below.
         ' These are decimal strings, unlike the hex register values, since "1023" cannot be two
         ' hex digits. They rise from 1 to 1023 over nine points, and each entry must stay larger
         ' than the one before for the table to keep that shape.

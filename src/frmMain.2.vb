@@ -290,7 +290,7 @@ Partial Public Class frmMain
             Return ("")
         End If
         ' This flag blocks a second read from starting while DoEvents is pumping. It is cleared
-        ' only on the normal return path below.
+        ' on the return paths below.
         SerialTransmissionFlag = True
         ' DataReceived ignores the buffer until at least this many bytes are waiting.
         ExpectedByteCount = 7
@@ -305,14 +305,17 @@ Partial Public Class frmMain
         MyByteArray(6) = &H0
         MyByteArray(7) = &HA
         MyByteArray(8) = &HD
+        RxString = ""
         SerialPort1.Write(MyByteArray, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
-        ' DoEvents lets the DataReceived handler fill RxString. The loop stops only once the reply
-        ' text holds "0A 0D".
+        ' DoEvents lets the DataReceived handler fill RxString. The loop stops once the reply text
+        ' holds "0A 0D", or with "FF" when none has come by the third tick.
         While Not RxString.Contains("0A 0D")
             Application.DoEvents()
+            If _100msCounter > 2 Then
+                Return CheckSerialResponseTime()
+            End If
         End While
         Dim TempCharArray As Char() = New Char(1) {}
         Dim TempCharArray2 As Char() = New Char(1) {}
@@ -403,7 +406,7 @@ Partial Public Class frmMain
         Dim i As Integer
         i = 0
 
-        txtBoxArray(0).Text = "00"
+        txtBoxArray(0).Text = "00" : txtBoxArray(1).Text = "00" : txtBoxArray(2).Text = "00"
         ' The lot text starts as "L1", and the characters from addresses 54-59 are appended to it.
         txtNumLot.Text = "L1" : txtNumWafer.Text = "" : txtNumSerial.Text = ""
         For i = 0 To 141

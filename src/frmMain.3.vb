@@ -33,15 +33,16 @@ Partial Public Class frmMain
             WriteBuffer(6) = 0
             WriteBuffer(7) = 10
             WriteBuffer(8) = &HD
+            RxString = ""
             SerialPort1.Write(WriteBuffer, 0, 9)
             Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
-            ' The EEPROM waits have no counter check, so each one returns only once the reply end
-            ' is seen.
+            ' Each EEPROM wait ends once the reply end is seen; when none has come by the third
+            ' tick, the write stops there.
             Do Until RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If _100msCounter > 2 Then Exit Sub
             Loop
             ' Blocks the UI thread for 30 ms before the next frame.
             Thread.Sleep(30)
@@ -60,13 +61,14 @@ Partial Public Class frmMain
             WriteBuffer(6) = &H49
             WriteBuffer(7) = 10
             WriteBuffer(8) = &HD
+            RxString = ""
             SerialPort1.Write(WriteBuffer, 0, 9)
             Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do Until RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If _100msCounter > 2 Then Exit Sub
             Loop
         Next i
 
@@ -83,13 +85,14 @@ Partial Public Class frmMain
             WriteBuffer(6) = 0
             WriteBuffer(7) = 10
             WriteBuffer(8) = &HD
+            RxString = ""
             SerialPort1.Write(WriteBuffer, 0, 9)
             Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do Until RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If _100msCounter > 2 Then Exit Sub
             Loop
         Next i
 
@@ -111,13 +114,14 @@ Partial Public Class frmMain
             WriteBuffer(6) = 0
             WriteBuffer(7) = 10
             WriteBuffer(8) = &HD
+            RxString = ""
             SerialPort1.Write(WriteBuffer, 0, 9)
             Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do Until RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If _100msCounter > 2 Then Exit Sub
             Loop
         Next i
 
@@ -134,13 +138,14 @@ Partial Public Class frmMain
             WriteBuffer(6) = 0
             WriteBuffer(7) = 10
             WriteBuffer(8) = &HD
+            RxString = ""
             SerialPort1.Write(WriteBuffer, 0, 9)
             Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do Until RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If _100msCounter > 2 Then Exit Sub
             Loop
         Next i
 
@@ -155,13 +160,14 @@ Partial Public Class frmMain
             WriteBuffer(6) = 0
             WriteBuffer(7) = 10
             WriteBuffer(8) = &HD
+            RxString = ""
             SerialPort1.Write(WriteBuffer, 0, 9)
             Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do Until RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If _100msCounter > 2 Then Exit Sub
             Loop
         Next i
 
@@ -176,13 +182,14 @@ Partial Public Class frmMain
             WriteBuffer(6) = 0
             WriteBuffer(7) = 10
             WriteBuffer(8) = &HD
+            RxString = ""
             SerialPort1.Write(WriteBuffer, 0, 9)
             Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do Until RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If _100msCounter > 2 Then Exit Sub
             Loop
         Next i
 
@@ -205,13 +212,14 @@ Partial Public Class frmMain
             WriteBuffer(6) = 0
             WriteBuffer(7) = 10
             WriteBuffer(8) = &HD
+            RxString = ""
             SerialPort1.Write(WriteBuffer, 0, 9)
             Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do Until RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If _100msCounter > 2 Then Exit Sub
             Loop
 
             WriteBuffer(0) = &H43
@@ -223,13 +231,14 @@ Partial Public Class frmMain
             WriteBuffer(6) = 0
             WriteBuffer(7) = 10
             WriteBuffer(8) = &HD
+            RxString = ""
             SerialPort1.Write(WriteBuffer, 0, 9)
             Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do Until RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If _100msCounter > 2 Then Exit Sub
             Loop
 
             ' j advances once per pass, while i advances by 2.
@@ -247,13 +256,14 @@ Partial Public Class frmMain
         WriteBuffer(6) = 0
         WriteBuffer(7) = 10
         WriteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 9)
         Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()
+            If _100msCounter > 2 Then Exit Sub
         Loop
 
         WriteBuffer(0) = &H43
@@ -265,13 +275,14 @@ Partial Public Class frmMain
         WriteBuffer(6) = 0
         WriteBuffer(7) = 10
         WriteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 9)
         Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()
+            If _100msCounter > 2 Then Exit Sub
         Loop
 
         WriteBuffer(0) = &H43
@@ -286,13 +297,14 @@ Partial Public Class frmMain
         WriteBuffer(6) = 0
         WriteBuffer(7) = 10
         WriteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 9)
         Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()
+            If _100msCounter > 2 Then Exit Sub
         Loop
 
         WriteBuffer(0) = &H43
@@ -304,13 +316,14 @@ Partial Public Class frmMain
         WriteBuffer(6) = 0
         WriteBuffer(7) = 10
         WriteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 9)
         Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()
+            If _100msCounter > 2 Then Exit Sub
         Loop
         '**************************************************************
 
@@ -327,13 +340,14 @@ Partial Public Class frmMain
             WriteBuffer(6) = 0
             WriteBuffer(7) = 10
             WriteBuffer(8) = &HD
+            RxString = ""
             SerialPort1.Write(WriteBuffer, 0, 9)
             Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do Until RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If _100msCounter > 2 Then Exit Sub
             Loop
         Next i
 
@@ -369,9 +383,9 @@ Partial Public Class frmMain
         WriteBuffer(6) = 0
         WriteBuffer(7) = 10
         WriteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()
@@ -567,9 +581,8 @@ Partial Public Class frmMain
         ' sending.
         If RegAddr > 255 Or RegAddr < 0 Then Return ""
 
-        SerialTransmissionFlag = True
-
         If SerialPort1.IsOpen = False Then SerialPort1.Open()
+        SerialTransmissionFlag = True
         ExpectedByteCount = 7
         Dim values(1) As Char
         Dim WriteBuffer(9) As Byte
@@ -584,9 +597,9 @@ Partial Public Class frmMain
         WriteBuffer(6) = &H49
         WriteBuffer(7) = 10
         WriteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()
@@ -630,9 +643,9 @@ Partial Public Class frmMain
         WriteBuffer(6) = &H53
         WriteBuffer(7) = 10
         WriteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()
@@ -649,9 +662,6 @@ Partial Public Class frmMain
 
     End Function
 
-    ''' <summary>
-    ''' This wait has no counter check, so it returns only once the reply end is seen.
-    ''' </summary>
     Private Function ReadFPGARegister(ByVal RegAddr As Integer) As String
 
         ': Give SerialTransmissionFlag True; Reset upon exiting Function
@@ -676,13 +686,15 @@ Partial Public Class frmMain
         WriteBuffer(6) = 0
         WriteBuffer(7) = 10
         WriteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()
-            EnableBtns()
+            If _100msCounter > 2 Then
+                Return CheckSerialResponseTime()
+            End If
         Loop
         values = RxString.ToCharArray(6, 2)
         string1 = New String(values)
@@ -717,13 +729,12 @@ Partial Public Class frmMain
         WriteBuffer(6) = 0
         WriteBuffer(7) = 10
         WriteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()
-            EnableBtns()
             If _100msCounter > 2 Then
                 Return CheckSerialResponseTime()
             End If
@@ -764,9 +775,9 @@ Partial Public Class frmMain
         WriteBuffer(6) = 0
         WriteBuffer(7) = 10
         WriteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()
@@ -809,9 +820,9 @@ Partial Public Class frmMain
         WriteBuffer(6) = 0
         WriteBuffer(7) = 10
         WriteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()
@@ -850,9 +861,9 @@ Partial Public Class frmMain
         WriteBuffer(6) = &H49
         WriteBuffer(7) = 10
         WriteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()
@@ -899,9 +910,9 @@ Partial Public Class frmMain
         Thread.Sleep(1)
 
         WriteBuffer(0) = &H72 'the letter r
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()
@@ -919,11 +930,12 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' Returns the third reply byte as a number. On timeout it returns Hex2Dec("FF").
+    ''' Returns the third reply byte as a number. On timeout it returns Hex2Dec("FF"), and 0 while
+    ''' another request is outstanding.
     ''' </summary>
     Private Function ReadOLEDSerial(ByVal RegAddr As Integer) As Byte
 
-        If SerialTransmissionFlag = True Then Return ""
+        If SerialTransmissionFlag = True Then Return 0
 
         SerialTransmissionFlag = True
 
@@ -943,9 +955,9 @@ Partial Public Class frmMain
         WriteBuffer(6) = &H49
         WriteBuffer(7) = 10
         WriteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()
@@ -961,13 +973,14 @@ Partial Public Class frmMain
 
     End Function
     ''' <summary>
-    ''' The numeric form of ReadOLEDEEPROMSXGA. On timeout it returns Hex2Dec("FF").
+    ''' The numeric form of ReadOLEDEEPROMSXGA. On timeout it returns Hex2Dec("FF"), and 0 while
+    ''' another request is outstanding or for an address outside 0 to 255.
     ''' </summary>
     Private Function ReadOLEDSerialSXGA(ByVal RegAddr As Integer) As Byte
 
-        If SerialTransmissionFlag = True Then Return ""
+        If SerialTransmissionFlag = True Then Return 0
 
-        If RegAddr > 255 Or RegAddr < 0 Then Return ""
+        If RegAddr > 255 Or RegAddr < 0 Then Return 0
 
         SerialTransmissionFlag = True
 
@@ -987,10 +1000,10 @@ Partial Public Class frmMain
         SerialPort1.Write(WriteBuffer, 0, 1)
         Thread.Sleep(1)
         WriteBuffer(0) = &H72
+        RxString = ""
         SerialPort1.Write(WriteBuffer, 0, 1)
 
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do Until RxString.Contains("0A 0D")
             Application.DoEvents()

@@ -13,11 +13,12 @@ Partial Public Class frmMain
         'Check if data is within range
         If (data > 255) Or (data < 0) Then Return ""
         If (RegAddr > 255) Or (RegAddr < 0) Then Return ""
-        SerialTransmissionFlag = True
         ExpectedByteCount = 7
         If SerialPort1.IsOpen = False Then
             SerialPort1.Open()
         End If
+        ' Set once the port is open, so that a port that fails to open leaves no transfer running.
+        SerialTransmissionFlag = True
 
         Dim SerialBuff(9) As Byte
         Dim RxStr(1) As Char
@@ -38,16 +39,19 @@ Partial Public Class frmMain
         SerialBuff(7) = 10 'line feed
         SerialBuff(8) = 13
 
+        RxString = ""
         SerialPort1.Write(SerialBuff, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
-        ' Ends only once "0A 0D" is in RxString. DoEvents is what lets received data reach
-        ' RxString while this loop runs.
+        ' Ends once "0A 0D" is in RxString, or with "FF" when none has come by the third tick.
+        ' DoEvents is what lets received data reach RxString while this loop runs.
         While Not (RxString.Contains("0A 0D") = True)
             Application.DoEvents()
             ' The 10 ms sleep keeps the wait from spinning the CPU between DoEvents calls.
             System.Threading.Thread.Sleep(10)
+            If _100msCounter > 2 Then
+                Return CheckSerialResponseTime()
+            End If
         End While
 
         Array.Resize(RxStr, 2)
@@ -89,10 +93,10 @@ Partial Public Class frmMain
         SerialBuff(7) = 10 'line feed
         SerialBuff(8) = 13
 
-        SerialPort1.Write(SerialBuff, 0, 9)
-        Application.DoEvents()
         ' Cleared so that the "0A 0D" test and the offsets below apply only to this reply.
         RxString = ""
+        SerialPort1.Write(SerialBuff, 0, 9)
+        Application.DoEvents()
         ' Reset so the timeout counts from when the command was sent.
         _100msCounter = 0
         While Not (RxString.Contains("0A 0D") = True)
@@ -138,9 +142,9 @@ Partial Public Class frmMain
         SerialBuff(7) = 10 'line feed
         SerialBuff(8) = 13
 
+        RxString = ""
         SerialPort1.Write(SerialBuff, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         While Not (RxString.Contains("0A 0D") = True)
             Application.DoEvents()
@@ -186,9 +190,9 @@ Partial Public Class frmMain
         SerialBuff(7) = 10 'line feed
         SerialBuff(8) = 13
 
+        RxString = ""
         SerialPort1.Write(SerialBuff, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         While Not (RxString.Contains("0A 0D") = True)
             Application.DoEvents()
@@ -297,11 +301,11 @@ Partial Public Class frmMain
 
         '53 S cmd to read both VBH and VCOM for SVGA
         SerialBuff(0) = 83
+        RxString = ""
         SerialPort1.Write(SerialBuff, 0, 1)
         Thread.Sleep(1)
         Application.DoEvents()
 
-        RxString = ""
         _100msCounter = 0
         While Not (RxString.Contains("0A 0D") = True)
             Application.DoEvents()
@@ -337,10 +341,10 @@ Partial Public Class frmMain
 
         '56 V cmd to Version for SVGA
         SerialBuff(0) = 86
+        RxString = ""
         SerialPort1.Write(SerialBuff, 0, 1)
         Application.DoEvents()
 
-        RxString = ""
         _100msCounter = 0
         While Not (RxString.Contains("0A 0D") = True)
             Application.DoEvents()
@@ -372,10 +376,10 @@ Partial Public Class frmMain
 
         '52 R cmd to read the first 17 registers for SVGA
         SerialBuff(0) = 82
+        RxString = ""
         SerialPort1.Write(SerialBuff, 0, 1)
         Application.DoEvents()
 
-        RxString = ""
         _100msCounter = 0
         While Not (RxString.Contains("0A 0D") = True)
             Application.DoEvents()
@@ -470,10 +474,10 @@ Partial Public Class frmMain
         SerialPort1.Write(SerialBuff, 0, 2)
         Thread.Sleep(1)
         SerialBuff(0) = 114 ' r
+        RxString = ""
         SerialPort1.Write(SerialBuff, 0, 1)
 
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         While Not (RxString.Contains("0A 0D") = True)
             Application.DoEvents()
@@ -521,10 +525,10 @@ Partial Public Class frmMain
         SerialPort1.Write(SerialBuff, 0, 1)
         Thread.Sleep(1)
         SerialBuff(0) = 78 'N '
+        RxString = ""
         SerialPort1.Write(SerialBuff, 0, 1)
 
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         While Not (RxString.Contains("0A 0D") = True)
             Application.DoEvents()
@@ -574,10 +578,10 @@ Partial Public Class frmMain
         SerialPort1.Write(SerialBuff, 0, 1)
         Thread.Sleep(1)
         SerialBuff(0) = 114 ' r
+        RxString = ""
         SerialPort1.Write(SerialBuff, 0, 1)
 
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         While Not (RxString.Contains("0A 0D") = True)
             Application.DoEvents()
@@ -628,19 +632,20 @@ Partial Public Class frmMain
 
   ''' <summary>
   ''' LUT update: the frame is C U F with all parameters zero. It allows more than 60 ticks, the
-  ''' longest wait in this file. EnableBtns and the flag reset run only after "0A 0D" is received.
+  ''' longest wait in this file. EnableBtns and the flag reset run after "0A 0D" is received or
+  ''' once that wait is over.
   ''' </summary>
   PRIVATE SUB btnUpdateLUT_Click(ByVal sender AS System.Object, ByVal e AS System.EventArgs) HANDLES btnUpdateLUT.Click
     IF SerialTransmissionFlag THEN EXIT SUB
 
     IF (IsProductSelected() = False) THEN EXIT SUB
 
-    SerialTransmissionFlag = True
     DisableBtns()
     ExpectedByteCount = 7
     IF SerialPort1.IsOpen = False THEN
       SerialPort1.Open()
     END IF
+    SerialTransmissionFlag = True
 
     DIM SerialBuff(9) AS Byte
     DIM RxStr(1) AS Char
@@ -656,13 +661,15 @@ Partial Public Class frmMain
     SerialBuff(7) = 10 'line feed
     SerialBuff(8) = 13
 
+    RxString = ""
     SerialPort1.Write(SerialBuff, 0, 9)
     Application.DoEvents()
-    RxString = ""
     _100msCounter = 0
     WHILE NOT (RxString.Contains("0A 0D") = True)
       Application.DoEvents()
       IF (_100msCounter > 60) THEN
+        SerialTransmissionFlag = False
+        EnableBtns()
         RETURN
       END IF
 

@@ -415,7 +415,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub radioSerialModeSPI_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        DeviceSerialMode = "I"
+        DeviceSerialMode = "S"
     End Sub
     Private Sub CreateDefaultsFolder()
         Dim sFolder As String
@@ -617,7 +617,7 @@ Partial Public Class frmMain
                             temp = CByte(addr - ah * 256)
                             al = temp
                         Else
-                            ah = CByte(addr)
+                            al = CByte(addr)
                         End If
                     End If
                     BlockData(0) = x
@@ -751,7 +751,7 @@ Partial Public Class frmMain
                 Thread.Sleep(160)
                 Msgs.Text = "loading Bootloader at Address: " & temphm & vbCrLf
 
-                For x = 0 To 64
+                For x = 0 To 63
                     WriteBuff(0) = Btldr(I + x)
                     SerialPort1.Write(WriteBuff, 0, 1)
                 Next x

@@ -86,15 +86,18 @@ Partial Public Class frmMain
                     ' other framing is sent.
                     System.Threading.Thread.Sleep(160)
                     Msgs.Text = "Loading NEW code at Address: " + AddrStr + vbCrLf
-                    For j = 0 To 64         '  write out ok
+                    For j = 0 To 63         '  the 64 bytes that the header announces
                         x1(0) = mem(CInt(i + j))
                         SerialPort1.Write(x1, 0, 1)
                     Next j
                     System.Windows.Forms.Application.DoEvents()
                     System.Threading.Thread.Sleep(60)
-                    ' The wait ends on the first non-empty read, whatever it contains, and has no
-                    ' timeout. Only a reply starting with K or N is reported.
+                    ' The wait ends on the first non-empty read, whatever it contains; after 35
+                    ' ticks without one, the programming ends. Only a reply starting with K or N
+                    ' is reported.
+                    _100msCounter = 0
                     Do While X = ""
+                        If _100msCounter > 35 Then Exit Sub
                         System.Windows.Forms.Application.DoEvents()
                         X = SerialPort1.ReadExisting()
                         If InStr(X, "K") = 1 Then
@@ -122,11 +125,11 @@ Partial Public Class frmMain
             MsgBox("Select a Comm Port First.")
             Exit Sub
         End If
-        OpenFileDialog1.ShowDialog()
         With OpenFileDialog1
             OpenFileDialog1.Title = "Hex file to load"
             OpenFileDialog1.DefaultExt = ".hex"
             OpenFileDialog1.Filter = "Hex (*.hex)|*.hex|All Files (*.*)|*.*"
+            If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
             If Len(OpenFileDialog1.FileName) = 0 Then Exit Sub
             If LCase(Strings.Right(OpenFileDialog1.FileName, 4)) <> ".hex" Then
                 MsgBox("Invalid file")
@@ -241,7 +244,7 @@ Partial Public Class frmMain
                 theline = Strings.Mid(theline, 2)         'remove start char
                 reclen = Hex2Dec(LSet(theline, 2))        'get the length field
                 theline = Strings.Mid(theline, 3) 'remove the length field
-                address = CLng(Val("&h" + LSet(theline, 4)))  'get the address
+                address = Hex2Dec(LSet(theline, 4))  'get the address
                 theline = Strings.Mid(theline, 5) 'remove the address
                 typ = CByte(Hex2Dec(LSet(theline, 2))) 'get the type field
                 theline = Strings.Mid(theline, 3) 'remove the type field
@@ -284,6 +287,7 @@ errhandler:
         MsgBox("Error opening '" & name & "' for input")
         Exit Sub
 datahandler:
+        FileClose(CInt(index))
         MsgBox("Error loading hex file")
         Exit Sub
     End Sub
@@ -397,12 +401,12 @@ datahandler:
     End Sub
 
     Private Sub A2DReadbtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles A2DReadbtn.Click
-        SerialTransmissionFlag = True
         ExpectedByteCount = 7
 
         If SerialPort1.IsOpen = False Then
             SerialPort1.Open()
         End If
+        SerialTransmissionFlag = True
 
         Dim byte_array(9) As Byte
         byte_array(0) = 67
@@ -415,17 +419,21 @@ datahandler:
         byte_array(6) = CByte(Asc(DeviceSerialMode))
         byte_array(7) = 10
         byte_array(8) = 13
+        RxString = ""
         SerialPort1.Write(byte_array, 0, 9)
 
         Application.DoEvents()
-        RxString = ""
 
         _100msCounter = 0
         ' RxString is never changed in this loop, so it only ends once text containing "0A 0D"
-        ' arrives from elsewhere. There is no timeout.
+        ' arrives from elsewhere, or when none has come by the third tick.
         While (RxString.Contains("0A 0D") = False)
 
             Application.DoEvents()
+            If _100msCounter > 2 Then
+                SerialTransmissionFlag = False
+                Exit Sub
+            End If
         End While
         Dim pic_char(1) As Char
         Dim pic_char_03(1) As Char
@@ -459,12 +467,12 @@ datahandler:
 
 
     Private Sub FWverBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FWverBtn.Click
-        SerialTransmissionFlag = True
         ExpectedByteCount = 7
 
         If SerialPort1.IsOpen = False Then
             SerialPort1.Open()
         End If
+        SerialTransmissionFlag = True
 
         Dim byte_array(9) As Byte
 
@@ -477,17 +485,21 @@ datahandler:
         byte_array(6) = 0
         byte_array(7) = 10
         byte_array(8) = 13
+        RxString = ""
         SerialPort1.Write(byte_array, 0, 9)
 
         Application.DoEvents()
-        RxString = ""
 
         _100msCounter = 0
-        ' This loop only ends once text containing "0A 0D" arrives from elsewhere, with no
-        ' timeout.
+        ' This loop only ends once text containing "0A 0D" arrives from elsewhere, or when none
+        ' has come by the third tick.
         While (RxString.Contains("0A 0D") = False)
 
             Application.DoEvents()
+            If _100msCounter > 2 Then
+                SerialTransmissionFlag = False
+                Exit Sub
+            End If
         End While
         Dim FWverArray(1) As Char
         Dim FWverStr As String

@@ -17,6 +17,8 @@ Friend Class DriveBoard
     Friend ReadOnly EEPROM(255) As Byte
     Friend ReadOnly Flash(131071) As Byte
     Friend Version As Byte = &H10
+    ''' <summary>While set, the board is off the line: it takes nothing and answers nothing.</summary>
+    Friend Unplugged As Boolean
     ''' <summary>The EEPROM page written by "W1", stored by "q0".</summary>
     Private ReadOnly Page As New Dictionary(Of Integer, Byte)
     ''' <summary>The bytes of the command that has begun and is not yet whole.</summary>
@@ -37,6 +39,7 @@ Friend Class DriveBoard
     ''' else Nothing.
     ''' </summary>
     Friend Function Take(ByVal b As Byte) As Byte()
+        If Unplugged Then Return Nothing
         Received.Add(b)
         Dim Answer As Byte() = Nothing
         Select Case Received(0)
@@ -45,8 +48,8 @@ Friend Class DriveBoard
                 Answer = Frame(Received.ToArray())
             Case &H45 ' "E": the boot loader's echo
                 Answer = New Byte() {AscW("A"c)}
-            Case 0, &H19 ' a flash block: flag msb lsb count, then count + 1 bytes
-                If Received.Count < 4 OrElse Received.Count < 5 + Received(3) Then Return Nothing
+            Case 0, &H19 ' a flash block: flag msb lsb count, then count bytes
+                If Received.Count < 4 OrElse Received.Count < 4 + Received(3) Then Return Nothing
                 Dim Address As Integer = If(Received(0) = &H19, 65536, 0) + Received(1) * 256 + Received(2)
                 For i As Integer = 0 To Received(3) - 1
                     Flash(Address + i) = Received(4 + i)

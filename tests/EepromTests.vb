@@ -57,5 +57,11 @@ Public Class EepromTests
         Assert.Equal(New Byte() {&H10, &H23, &H1, &H22}, Stored.Skip(97).Take(4))
         Assert.Equal(New Byte() {CByte(Today.Month), CByte(Today.Day), CByte(Today.Year \ 100), CByte(Today.Year Mod 100)}, Stored.Skip(130).Take(4))
         Assert.True(W.Main.btnEEPROMWrite.Enabled)
+
+        ' A board that never answers: the write stops at the first unanswered frame.
+        DriveBoard.Current.Unplugged = True
+        W.Main.btnEEPROMWrite.PerformClick()
+        DriveBoard.Current.Unplugged = False
+        Assert.True(W.Main.btnEEPROMWrite.Enabled)
     End Sub
 End Class

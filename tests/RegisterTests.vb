@@ -34,6 +34,12 @@ Public Class RegisterTests
         W.Main.btnWriteRegisters.PerformClick()
 
         Assert.Equal(Values, DriveBoard.Current.Registers.Take(48).Select(Function(r) r.ToString("X2")))
+
+        ' A board that never answers: each write times out, and the buttons come back.
+        DriveBoard.Current.Unplugged = True
+        W.Main.btnWriteRegisters.PerformClick()
+        DriveBoard.Current.Unplugged = False
+        Assert.True(W.Main.btnWriteRegisters.Enabled)
     End Sub
 
     <Fact>

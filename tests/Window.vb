@@ -3,7 +3,8 @@ Imports System.Reflection
 ''' <summary>
 ''' frmMain as a user has it: created and shown on the test's thread, the board's port chosen.
 ''' A WinForms Timer answers its message boxes (under Mono each is a form in Application.OpenForms)
-''' and keeps their texts, and types HexFile into the Program button's file dialog.
+''' and keeps their texts, and types HexFile into the Program button's file dialog (or cancels it
+''' when HexFile is "").
 ''' </summary>
 Friend Class Window
     Friend Shared ReadOnly DefaultsFile As String = IO.Path.Combine(Application.StartupPath, "VGA.txt")
@@ -81,8 +82,9 @@ Friend Class Window
         Next
         If HexFile IsNot Nothing AndAlso CType(Field(Main.OpenFileDialog1, "form", GetType(FileDialog)), Form).Visible Then
             CType(Field(Main.OpenFileDialog1, "fileNameComboBox", GetType(FileDialog)), ComboBox).Text = HexFile
+            Dim Choice As String = If(HexFile = "", "cancelButton", "openSaveButton")
             HexFile = Nothing
-            CType(Field(Main.OpenFileDialog1, "openSaveButton", GetType(FileDialog)), Button).PerformClick()
+            CType(Field(Main.OpenFileDialog1, Choice, GetType(FileDialog)), Button).PerformClick()
         End If
     End Sub
 End Class
