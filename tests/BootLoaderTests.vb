@@ -24,9 +24,7 @@ Public Class BootLoaderTests
         Assert.Equal("1.0", W.Main.FWver.Text)
 
         ' A board that never answers leaves the box as it was, and the next click is served.
-        DriveBoard.Current.Unplugged = True
-        W.Main.FWverBtn.PerformClick()
-        DriveBoard.Current.Unplugged = False
+        Window.ClickUnplugged(W.Main.FWverBtn)
         W.Main.FWver.Text = ""
         W.Main.FWverBtn.PerformClick()
         Assert.Equal("1.0", W.Main.FWver.Text)

@@ -59,9 +59,7 @@ Public Class EepromTests
         Assert.True(W.Main.btnEEPROMWrite.Enabled)
 
         ' A board that never answers: the write stops at the first unanswered frame.
-        DriveBoard.Current.Unplugged = True
-        W.Main.btnEEPROMWrite.PerformClick()
-        DriveBoard.Current.Unplugged = False
+        Window.ClickUnplugged(W.Main.btnEEPROMWrite)
         Assert.True(W.Main.btnEEPROMWrite.Enabled)
     End Sub
 End Class

@@ -11,9 +11,7 @@ Public Class GammaTests
         Assert.Equal({"07", "2F", "57", "7F", "A7", "CF"}, Window.Boxes(W.Main.PanelFPGA).Take(6))
 
         ' A board that never answers: each read times out as "FF".
-        DriveBoard.Current.Unplugged = True
-        W.Main.btnFPGARead.PerformClick()
-        DriveBoard.Current.Unplugged = False
+        Window.ClickUnplugged(W.Main.btnFPGARead)
         Assert.Equal(Enumerable.Repeat("FF", 6), Window.Boxes(W.Main.PanelFPGA).Take(6))
         Assert.True(W.Main.btnFPGARead.Enabled)
     End Sub
@@ -62,9 +60,7 @@ Public Class GammaTests
         Assert.True(W.Main.btnUpdateLUT.Enabled)
 
         ' Unanswered, it gives up with the buttons enabled, and the next update is served.
-        DriveBoard.Current.Unplugged = True
-        W.Main.btnUpdateLUT.PerformClick()
-        DriveBoard.Current.Unplugged = False
+        Window.ClickUnplugged(W.Main.btnUpdateLUT)
         Assert.True(W.Main.btnGammaRead.Enabled)
         W.Main.rtbReceived.Text = ""
         W.Main.btnUpdateLUT.PerformClick()
@@ -105,9 +101,7 @@ Public Class GammaTests
         Assert.Equal(7, CInt(DriveBoard.Current.Registers(&HA)))
 
         ' A board that never answers: each read times out, and the boxes show Val("FF"), 0.
-        DriveBoard.Current.Unplugged = True
-        W.Main.btnVGNRead.PerformClick()
-        DriveBoard.Current.Unplugged = False
+        Window.ClickUnplugged(W.Main.btnVGNRead)
         Assert.Equal(Enumerable.Repeat("0", 8), Window.Boxes(W.Main.PanelVGN))
         Assert.True(W.Main.btnVGNRead.Enabled)
     End Sub
@@ -122,9 +116,7 @@ Public Class GammaTests
         Assert.Equal("777", W.Main.A2Ddata.Text)
 
         ' A board that never answers leaves the box as it was, and the next click is served.
-        DriveBoard.Current.Unplugged = True
-        W.Main.A2DReadbtn.PerformClick()
-        DriveBoard.Current.Unplugged = False
+        Window.ClickUnplugged(W.Main.A2DReadbtn)
         DriveBoard.Current.Gamma(3) = 778
         W.Main.A2DReadbtn.PerformClick()
         Assert.Equal("778", W.Main.A2Ddata.Text)

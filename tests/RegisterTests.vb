@@ -36,9 +36,7 @@ Public Class RegisterTests
         Assert.Equal(Values, DriveBoard.Current.Registers.Take(48).Select(Function(r) r.ToString("X2")))
 
         ' A board that never answers: each write times out, and the buttons come back.
-        DriveBoard.Current.Unplugged = True
-        W.Main.btnWriteRegisters.PerformClick()
-        DriveBoard.Current.Unplugged = False
+        Window.ClickUnplugged(W.Main.btnWriteRegisters)
         Assert.True(W.Main.btnWriteRegisters.Enabled)
     End Sub
 

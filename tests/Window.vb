@@ -61,6 +61,16 @@ Friend Class Window
         Next
     End Sub
 
+    ''' <summary>A click while the board is off the line; it is back on the line afterwards.</summary>
+    Friend Shared Sub ClickUnplugged(ByVal button As Button)
+        DriveBoard.Current.Unplugged = True
+        Try
+            button.PerformClick()
+        Finally
+            DriveBoard.Current.Unplugged = False
+        End Try
+    End Sub
+
     ''' <summary>A click on the slider's right arrow.</summary>
     Friend Shared Sub SmallIncrement(ByVal slider As ScrollBar)
         GetType(ScrollBar).GetMethod("SmallIncrement", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(slider, Nothing)
