@@ -601,416 +601,416 @@ Partial Public Class frmMain
     ''' SXGA write: O, then H with the address, J with the data, and W, each followed by a 5 ms
     ''' pause. No reply is awaited and "" is always returned.
     ''' </summary>
-    PRIVATE FUNCTION WriteRegisterSXGA(BYVAL RegAddr As Integer, BYVAL data As Integer) AS String
-    IF SerialTransmissionFlag THEN RETURN ""
-    'Check if data is within range
-    IF (data > 255) OR (data < 0) THEN RETURN ""
-    IF (RegAddr > 255) OR (RegAddr < 0) THEN RETURN ""
-    SerialTransmissionFlag = True
-    ExpectedByteCount = 3
-    DIM SerialBuff(1) AS Byte
+    Private Function WriteRegisterSXGA(ByVal RegAddr As Integer, ByVal data As Integer) As String
+        If SerialTransmissionFlag Then Return ""
+        'Check if data is within range
+        If (data > 255) Or (data < 0) Then Return ""
+        If (RegAddr > 255) Or (RegAddr < 0) Then Return ""
+        SerialTransmissionFlag = True
+        ExpectedByteCount = 3
+        Dim SerialBuff(1) As Byte
 
 
-    SerialBuff(0) = 79 ' O
-    SerialPort1.Write(SerialBuff, 0, 1)
-    Thread.Sleep(5)
-    SerialBuff(0) = 72 ' H
-    SerialBuff(1) = CType(RegAddr, Byte)
-    SerialPort1.Write(SerialBuff, 0, 2)
-    Thread.Sleep(5)
-    SerialBuff(0) = 74 ' J
-    SerialBuff(1) = CType(data, Byte)
-    SerialPort1.Write(SerialBuff, 0, 2)
-    Thread.Sleep(5)
-    SerialBuff(0) = 87 ' W
-    SerialPort1.Write(SerialBuff, 0, 1)
-    Thread.Sleep(5)
-    Application.DoEvents()
-    WriteRegisterSXGA = ""
-    SerialTransmissionFlag = False
-    END FUNCTION
-
-  ''' <summary>
-  ''' LUT update: the frame is C U F with all parameters zero. It allows more than 60 ticks, the
-  ''' longest wait in this file. EnableBtns and the flag reset run after "0A 0D" is received or
-  ''' once that wait is over.
-  ''' </summary>
-  PRIVATE SUB btnUpdateLUT_Click(ByVal sender AS System.Object, ByVal e AS System.EventArgs) HANDLES btnUpdateLUT.Click
-    IF SerialTransmissionFlag THEN EXIT SUB
-
-    IF (IsProductSelected() = False) THEN EXIT SUB
-
-    DisableBtns()
-    ExpectedByteCount = 7
-    IF SerialPort1.IsOpen = False THEN
-      SerialPort1.Open()
-    END IF
-    SerialTransmissionFlag = True
-
-    DIM SerialBuff(9) AS Byte
-    DIM RxStr(1) AS Char
-    DIM RxStr1 AS String
-
-    SerialBuff(0) = 67 ' C
-    SerialBuff(1) = 85 ' U
-    SerialBuff(2) = 70 ' F
-    SerialBuff(3) = CType(0, Byte)
-    SerialBuff(4) = 0
-    SerialBuff(5) = 0
-    SerialBuff(6) = 0
-    SerialBuff(7) = 10 'line feed
-    SerialBuff(8) = 13
-
-    RxString = ""
-    SerialPort1.Write(SerialBuff, 0, 9)
-    Application.DoEvents()
-    _100msCounter = 0
-    WHILE NOT (RxString.Contains("0A 0D") = True)
-      Application.DoEvents()
-      IF (_100msCounter > 60) THEN
+        SerialBuff(0) = 79 ' O
+        SerialPort1.Write(SerialBuff, 0, 1)
+        Thread.Sleep(5)
+        SerialBuff(0) = 72 ' H
+        SerialBuff(1) = CType(RegAddr, Byte)
+        SerialPort1.Write(SerialBuff, 0, 2)
+        Thread.Sleep(5)
+        SerialBuff(0) = 74 ' J
+        SerialBuff(1) = CType(data, Byte)
+        SerialPort1.Write(SerialBuff, 0, 2)
+        Thread.Sleep(5)
+        SerialBuff(0) = 87 ' W
+        SerialPort1.Write(SerialBuff, 0, 1)
+        Thread.Sleep(5)
+        Application.DoEvents()
+        WriteRegisterSXGA = ""
         SerialTransmissionFlag = False
+    End Function
+
+    ''' <summary>
+    ''' LUT update: the frame is C U F with all parameters zero. It allows more than 60 ticks, the
+    ''' longest wait in this file. EnableBtns and the flag reset run after "0A 0D" is received or
+    ''' once that wait is over.
+    ''' </summary>
+    Private Sub btnUpdateLUT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdateLUT.Click
+        If SerialTransmissionFlag Then Exit Sub
+
+        If (IsProductSelected() = False) Then Exit Sub
+
+        DisableBtns()
+        ExpectedByteCount = 7
+        If SerialPort1.IsOpen = False Then
+            SerialPort1.Open()
+        End If
+        SerialTransmissionFlag = True
+
+        Dim SerialBuff(9) As Byte
+        Dim RxStr(1) As Char
+        Dim RxStr1 As String
+
+        SerialBuff(0) = 67 ' C
+        SerialBuff(1) = 85 ' U
+        SerialBuff(2) = 70 ' F
+        SerialBuff(3) = CType(0, Byte)
+        SerialBuff(4) = 0
+        SerialBuff(5) = 0
+        SerialBuff(6) = 0
+        SerialBuff(7) = 10 'line feed
+        SerialBuff(8) = 13
+
+        RxString = ""
+        SerialPort1.Write(SerialBuff, 0, 9)
+        Application.DoEvents()
+        _100msCounter = 0
+        While Not (RxString.Contains("0A 0D") = True)
+            Application.DoEvents()
+            If (_100msCounter > 60) Then
+                SerialTransmissionFlag = False
+                EnableBtns()
+                Return
+            End If
+
+        End While
+
+        Array.Resize(RxStr, 2)
+        RxStr = RxString.ToCharArray(6, 2)
+        RxStr1 = New String(RxStr)
         EnableBtns()
-        RETURN
-      END IF
-
-    END WHILE
-
-    Array.Resize(RxStr, 2)
-    RxStr = RxString.ToCharArray(6, 2)
-    RxStr1 = New String(RxStr)
-    EnableBtns()
-        SerialTransmissionFlag = False
-  End Sub
-
-  ''' <summary>
-  ''' Sends nine characters through the string overload, so they go out in SerialPort1.Encoding.
-  ''' Unlike the byte frames, there is no LF/CR trailer and no reply is awaited.
-  ''' </summary>
-  Private Sub btnSendCommand_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-    If SerialTransmissionFlag Then Exit Sub
-    SerialTransmissionFlag = True
-    Dim SerialBuff(8) As Char
-    SerialBuff(0) = "C"c
-    SerialBuff(1) = "R"c
-    SerialBuff(2) = "O"c
-    SerialBuff(3) = Chr(5)
-    SerialBuff(4) = Chr(0)
-    SerialBuff(5) = Chr(0)
-    SerialBuff(6) = Chr(0)
-    SerialBuff(7) = Chr(0)
-    SerialBuff(8) = Chr(0)
-    Dim SerialBuffs As String = New String(SerialBuff)
-    SerialPort1.Write(SerialBuffs)
         SerialTransmissionFlag = False
     End Sub
 
-  Private Sub btnProdWUXGA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProdWUXGA.Click
-    DUT = "WUXGA"
-    ' SetupProduct runs before the port check, so the product is selected even when no port is
-    ' chosen. The message only warns.
-    SetupProduct()
-    If (cmbPort.Text = "") Then
-      MessageBox.Show("Please select a Comm Port.")
-      Exit Sub
-    End If
-  End Sub
+    ''' <summary>
+    ''' Sends nine characters through the string overload, so they go out in SerialPort1.Encoding.
+    ''' Unlike the byte frames, there is no LF/CR trailer and no reply is awaited.
+    ''' </summary>
+    Private Sub btnSendCommand_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If SerialTransmissionFlag Then Exit Sub
+        SerialTransmissionFlag = True
+        Dim SerialBuff(8) As Char
+        SerialBuff(0) = "C"c
+        SerialBuff(1) = "R"c
+        SerialBuff(2) = "O"c
+        SerialBuff(3) = Chr(5)
+        SerialBuff(4) = Chr(0)
+        SerialBuff(5) = Chr(0)
+        SerialBuff(6) = Chr(0)
+        SerialBuff(7) = Chr(0)
+        SerialBuff(8) = Chr(0)
+        Dim SerialBuffs As String = New String(SerialBuff)
+        SerialPort1.Write(SerialBuffs)
+        SerialTransmissionFlag = False
+    End Sub
+
+    Private Sub btnProdWUXGA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProdWUXGA.Click
+        DUT = "WUXGA"
+        ' SetupProduct runs before the port check, so the product is selected even when no port is
+        ' chosen. The message only warns.
+        SetupProduct()
+        If (cmbPort.Text = "") Then
+            MessageBox.Show("Please select a Comm Port.")
+            Exit Sub
+        End If
+    End Sub
 
 
-  Private Sub btnProdVGA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProdVGA.Click
-    DUT = "VGA"
-    SetupProduct()
-    If (cmbPort.Text = "") Then
-      MessageBox.Show("Please select a Comm Port.")
-      Exit Sub
-    End If
-  End Sub
+    Private Sub btnProdVGA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProdVGA.Click
+        DUT = "VGA"
+        SetupProduct()
+        If (cmbPort.Text = "") Then
+            MessageBox.Show("Please select a Comm Port.")
+            Exit Sub
+        End If
+    End Sub
 
-  Private Sub SetProdVGA()
-    DUT = "VGA"
-    SetupProduct()
-    If (cmbPort.Text = "") Then
-      MessageBox.Show("Please select a Comm Port.")
-      Exit Sub
-    End If
-  End Sub
+    Private Sub SetProdVGA()
+        DUT = "VGA"
+        SetupProduct()
+        If (cmbPort.Text = "") Then
+            MessageBox.Show("Please select a Comm Port.")
+            Exit Sub
+        End If
+    End Sub
 
-  Private Sub setProdWUXGA()
-    DUT = "WUXGA"
-    SetupProduct()
-    If (cmbPort.Text = "") Then
-      MessageBox.Show("Please select a Comm Port.")
-      Exit Sub
-    End If
-  End Sub
+    Private Sub setProdWUXGA()
+        DUT = "WUXGA"
+        SetupProduct()
+        If (cmbPort.Text = "") Then
+            MessageBox.Show("Please select a Comm Port.")
+            Exit Sub
+        End If
+    End Sub
 
-  Private Sub setProdDSVGA()
-    DUT = "DSVGA"
-    SetupProduct()
-    If (cmbPort.Text = "") Then
-      MessageBox.Show("Please select a Comm Port.")
-      Exit Sub
-    End If
-  End Sub
+    Private Sub setProdDSVGA()
+        DUT = "DSVGA"
+        SetupProduct()
+        If (cmbPort.Text = "") Then
+            MessageBox.Show("Please select a Comm Port.")
+            Exit Sub
+        End If
+    End Sub
 
-  Private Sub btnProdXGA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProdXGA.Click
-    DUT = "XGA"
-    SetupProduct()
-    If (cmbPort.Text = "") Then
-      MessageBox.Show("Please select a Comm Port.")
-      Exit Sub
-    End If
-  End Sub
+    Private Sub btnProdXGA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProdXGA.Click
+        DUT = "XGA"
+        SetupProduct()
+        If (cmbPort.Text = "") Then
+            MessageBox.Show("Please select a Comm Port.")
+            Exit Sub
+        End If
+    End Sub
 
-  Private Sub btnProdDSVGA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProdDSVGA.Click
-    DUT = "DSVGA"
-    SetupProduct()
-    If (cmbPort.Text = "") Then
-      MessageBox.Show("Please select a Comm Port.")
-      Exit Sub
-    End If
-  End Sub
+    Private Sub btnProdDSVGA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProdDSVGA.Click
+        DUT = "DSVGA"
+        SetupProduct()
+        If (cmbPort.Text = "") Then
+            MessageBox.Show("Please select a Comm Port.")
+            Exit Sub
+        End If
+    End Sub
 
-  Private Sub btnProdSXGA096_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProdSXGA096.Click
-    DUT = "SXGA096"
-    SetupProduct()
-    If (cmbPort.Text = "") Then
-      MessageBox.Show("Please select a Comm Port.")
-      Exit Sub
-    End If
-  End Sub
+    Private Sub btnProdSXGA096_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProdSXGA096.Click
+        DUT = "SXGA096"
+        SetupProduct()
+        If (cmbPort.Text = "") Then
+            MessageBox.Show("Please select a Comm Port.")
+            Exit Sub
+        End If
+    End Sub
 
-  Private Sub SetupControlsForTesting()
-    btnReadEEPROM.Enabled = True
-    btnProdRev2.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
-    btnProd3D.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
-    btnProdVGA.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
-    btnProdSXGA.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
-    btnProdWUXGA.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
-    btnProdXGA.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
-    btnProdSXGA096.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
-    btnProdDSVGA.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
-  End Sub
+    Private Sub SetupControlsForTesting()
+        btnReadEEPROM.Enabled = True
+        btnProdRev2.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
+        btnProd3D.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
+        btnProdVGA.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
+        btnProdSXGA.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
+        btnProdWUXGA.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
+        btnProdXGA.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
+        btnProdSXGA096.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
+        btnProdDSVGA.BackColor = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
+    End Sub
 
-  Private Sub SetupProduct()
-    ' Resets every product button to the control colour, so only the one highlighted below stays
-    ' green.
-    SetupControlsForTesting()
-    'close the port so you can have successfull check sum
-    IF SerialPort1.IsOpen Then
-      SerialPort1.Close()
-    END IF
-    ' A DUT value not listed here keeps the previous DUTRegistersCount, scroll ranges and labels.
-    IF (DUT = "XGA") THEN
-      btnProdXGA.BackColor = System.Drawing.Color.LawnGreen
-      ExpectedByteCount = 7
-      btnReadEEPROM.Text = "Setup"
-      ' DUTRegistersCount is the highest register index, so XGA shows 61 registers (0-60).
-      DUTRegistersCount = 60
-      cmbNumWafer.Visible = False
-      txtNumWafer.Visible = True
-      scrlBRT1.Minimum = 0
-      scrlBRT1.Maximum = 180
-      scrlBRT2.Minimum = 0
-      scrlBRT2.Maximum = 127
-      lblScrll1.Text = "IDRF"
-      lblScrl2.Text = "DIMCTL"
-    ElseIf (DUT = "SXGA096") THEN
-      btnProdSXGA096.BackColor = System.Drawing.Color.LawnGreen
-      ExpectedByteCount = 7
-      btnReadEEPROM.Text = "Setup"
-      DUTRegistersCount = 68
-      cmbNumWafer.Visible = False
-      txtNumWafer.Visible = True
+    Private Sub SetupProduct()
+        ' Resets every product button to the control colour, so only the one highlighted below stays
+        ' green.
+        SetupControlsForTesting()
+        'close the port so you can have successfull check sum
+        If SerialPort1.IsOpen Then
+            SerialPort1.Close()
+        End If
+        ' A DUT value not listed here keeps the previous DUTRegistersCount, scroll ranges and labels.
+        If (DUT = "XGA") Then
+            btnProdXGA.BackColor = System.Drawing.Color.LawnGreen
+            ExpectedByteCount = 7
+            btnReadEEPROM.Text = "Setup"
+            ' DUTRegistersCount is the highest register index, so XGA shows 61 registers (0-60).
+            DUTRegistersCount = 60
+            cmbNumWafer.Visible = False
+            txtNumWafer.Visible = True
+            scrlBRT1.Minimum = 0
+            scrlBRT1.Maximum = 180
+            scrlBRT2.Minimum = 0
+            scrlBRT2.Maximum = 127
+            lblScrll1.Text = "IDRF"
+            lblScrl2.Text = "DIMCTL"
+        ElseIf (DUT = "SXGA096") Then
+            btnProdSXGA096.BackColor = System.Drawing.Color.LawnGreen
+            ExpectedByteCount = 7
+            btnReadEEPROM.Text = "Setup"
+            DUTRegistersCount = 68
+            cmbNumWafer.Visible = False
+            txtNumWafer.Visible = True
 
-      scrlBRT1.Minimum = 0
-      scrlBRT1.Maximum = 180
-      scrlBRT2.Minimum = 0
-      scrlBRT2.Maximum = 127
-      lblScrll1.Text = "IDRF"
-      lblScrl2.Text = "DIMCTL"
-    ELSEIF (DUT = "DSVGA") THEN
-         btnProdDSVGA.BackColor = System.Drawing.Color.LawnGreen
-         ExpectedByteCount = 7
-         btnReadEEPROM.Text = "Read"
-         DUTRegistersCount = 59
-      cmbNumWafer.Visible = False
-      txtNumWafer.Visible = True
-      scrlBRT1.Minimum = 0
-      scrlBRT1.Maximum = 180
-      scrlBRT2.Minimum = 0
-      scrlBRT2.Maximum = 127
-      lblScrll1.Text = "IDRF"
-      lblScrl2.Text = "DIMCTL"
-    ELSEIF (DUT = "WUXGA") THEN
-      btnProdWUXGA.BackColor = System.Drawing.Color.LawnGreen
-      ExpectedByteCount = 7
-      btnReadEEPROM.Text = "Read"
-      DUTRegistersCount = 57
-      cmbNumWafer.Visible = False
-      txtNumWafer.Visible = True
-      scrlBRT1.Minimum = 0
-      scrlBRT1.Maximum = 180
-      scrlBRT2.Minimum = 0
-      scrlBRT2.Maximum = 127
-      lblScrll1.Text = "IDRF"
-      lblScrl2.Text = "DIMCTL"
-    ELSEIF (DUT = "VGA") THEN
-      btnProdVGA.BackColor = System.Drawing.Color.LawnGreen
-      ExpectedByteCount = 7
-      btnReadEEPROM.Text = "Read"
-      DUTRegistersCount = 47
-      cmbNumWafer.Visible = False
-      txtNumWafer.Visible = True
-      scrlBRT1.Minimum = 0
-      scrlBRT1.Maximum = 180
-      scrlBRT2.Minimum = 0
-      scrlBRT2.Maximum = 127
-      lblScrll1.Text = "IDRF"
-      lblScrl2.Text = "DIMCTL"
-    END IF
-    ' Names must be cleared first because SetupRegNames appends with &=. Otherwise, selecting a
-    ' product twice would double each label.
-    ClearRegisterNames()
-    modDefaultRegisters.ClearDefaultRegValues()
-    Dim regcnt As Integer
-    ' txtBoxArray must have at least DUTRegistersCount + 1 entries: 69 for SXGA096.
-    FOR regcnt = 0 To DUTRegistersCount
-      txtBoxArray(regcnt).Text = DefaultRegs(regcnt)
-      txtBoxArray(regcnt).BackColor = System.Drawing.Color.GreenYellow
-      Application.DoEvents()
-    Next regcnt
-    SetDefaultRegistersNames(DUT)
-    SetupRegNames()
-    btnOpenDefaultsFile_Click(Nothing, Nothing)
-    ScanDirection = 0
-  End Sub
+            scrlBRT1.Minimum = 0
+            scrlBRT1.Maximum = 180
+            scrlBRT2.Minimum = 0
+            scrlBRT2.Maximum = 127
+            lblScrll1.Text = "IDRF"
+            lblScrl2.Text = "DIMCTL"
+        ElseIf (DUT = "DSVGA") Then
+            btnProdDSVGA.BackColor = System.Drawing.Color.LawnGreen
+            ExpectedByteCount = 7
+            btnReadEEPROM.Text = "Read"
+            DUTRegistersCount = 59
+            cmbNumWafer.Visible = False
+            txtNumWafer.Visible = True
+            scrlBRT1.Minimum = 0
+            scrlBRT1.Maximum = 180
+            scrlBRT2.Minimum = 0
+            scrlBRT2.Maximum = 127
+            lblScrll1.Text = "IDRF"
+            lblScrl2.Text = "DIMCTL"
+        ElseIf (DUT = "WUXGA") Then
+            btnProdWUXGA.BackColor = System.Drawing.Color.LawnGreen
+            ExpectedByteCount = 7
+            btnReadEEPROM.Text = "Read"
+            DUTRegistersCount = 57
+            cmbNumWafer.Visible = False
+            txtNumWafer.Visible = True
+            scrlBRT1.Minimum = 0
+            scrlBRT1.Maximum = 180
+            scrlBRT2.Minimum = 0
+            scrlBRT2.Maximum = 127
+            lblScrll1.Text = "IDRF"
+            lblScrl2.Text = "DIMCTL"
+        ElseIf (DUT = "VGA") Then
+            btnProdVGA.BackColor = System.Drawing.Color.LawnGreen
+            ExpectedByteCount = 7
+            btnReadEEPROM.Text = "Read"
+            DUTRegistersCount = 47
+            cmbNumWafer.Visible = False
+            txtNumWafer.Visible = True
+            scrlBRT1.Minimum = 0
+            scrlBRT1.Maximum = 180
+            scrlBRT2.Minimum = 0
+            scrlBRT2.Maximum = 127
+            lblScrll1.Text = "IDRF"
+            lblScrl2.Text = "DIMCTL"
+        End If
+        ' Names must be cleared first because SetupRegNames appends with &=. Otherwise, selecting a
+        ' product twice would double each label.
+        ClearRegisterNames()
+        modDefaultRegisters.ClearDefaultRegValues()
+        Dim regcnt As Integer
+        ' txtBoxArray must have at least DUTRegistersCount + 1 entries: 69 for SXGA096.
+        For regcnt = 0 To DUTRegistersCount
+            txtBoxArray(regcnt).Text = DefaultRegs(regcnt)
+            txtBoxArray(regcnt).BackColor = System.Drawing.Color.GreenYellow
+            Application.DoEvents()
+        Next regcnt
+        SetDefaultRegistersNames(DUT)
+        SetupRegNames()
+        btnOpenDefaultsFile_Click(Nothing, Nothing)
+        ScanDirection = 0
+    End Sub
 
-  Private Sub EnableBtns()
-    btnReadRegisters.Enabled = True
-    btnWriteRegisters.Enabled = True
-    btnProdXGA.Enabled = True
-    btnProdWUXGA.Enabled = True
-    btnProdSXGA.Enabled = True
-    btnProd3D.Enabled = True
-    btnProdVGA.Enabled = True
-    btnProdRev2.Enabled = True
-    btnProdSXGA096.Enabled = True
-    btnProdDSVGA.Enabled = True
-    btnReadEEPROM.Enabled = True
-    LoadDefaultGamma.Enabled = True
-    A2DReadbtn.Enabled = True
-    gbx2.Enabled = True
-    CalibrateBtn.Enabled = True
-    cmdReadBtn.Enabled = True
-    btnReadBRT.Enabled = True
-    btnOpenFile.Enabled = True
-    btnWriteFile.Enabled = True
-    btnVGNRead.Enabled = True
-    btnUpdateLUT.Enabled = True
-    btnGammaRead.Enabled = True
-    btnFPGARead.Enabled = True
-    btnGammaWrite.Enabled = True
-    btnFPGAWrite.Enabled = True
-    btnSetSystemGamma.Enabled = True
-    btnFPGARead.Enabled = True
-    btnFPGAWrite.Enabled = True
-    btnGammaRead.Enabled = True
-    btnFPGAWrite.Enabled = True
-    btnGammaRead.Enabled = True
-    btnUpdateLUT.Enabled = True
-    scrlBRT1.Enabled = True
-    scrlBRT2.Enabled = True
-  End Sub
+    Private Sub EnableBtns()
+        btnReadRegisters.Enabled = True
+        btnWriteRegisters.Enabled = True
+        btnProdXGA.Enabled = True
+        btnProdWUXGA.Enabled = True
+        btnProdSXGA.Enabled = True
+        btnProd3D.Enabled = True
+        btnProdVGA.Enabled = True
+        btnProdRev2.Enabled = True
+        btnProdSXGA096.Enabled = True
+        btnProdDSVGA.Enabled = True
+        btnReadEEPROM.Enabled = True
+        LoadDefaultGamma.Enabled = True
+        A2DReadbtn.Enabled = True
+        gbx2.Enabled = True
+        CalibrateBtn.Enabled = True
+        cmdReadBtn.Enabled = True
+        btnReadBRT.Enabled = True
+        btnOpenFile.Enabled = True
+        btnWriteFile.Enabled = True
+        btnVGNRead.Enabled = True
+        btnUpdateLUT.Enabled = True
+        btnGammaRead.Enabled = True
+        btnFPGARead.Enabled = True
+        btnGammaWrite.Enabled = True
+        btnFPGAWrite.Enabled = True
+        btnSetSystemGamma.Enabled = True
+        btnFPGARead.Enabled = True
+        btnFPGAWrite.Enabled = True
+        btnGammaRead.Enabled = True
+        btnFPGAWrite.Enabled = True
+        btnGammaRead.Enabled = True
+        btnUpdateLUT.Enabled = True
+        scrlBRT1.Enabled = True
+        scrlBRT2.Enabled = True
+    End Sub
 
-  Private Sub DisableBtns()
-    'disable most of the  buttons
-    btnReadRegisters.Enabled = False
-    btnWriteRegisters.Enabled = False
-    ' Of the product buttons, only DSVGA and XGA are disabled here. WUXGA, SXGA, SXGA096, 3D, VGA
-    ' and Rev2 stay clickable during a transfer.
-    btnProdDSVGA.Enabled = False
-    btnReadEEPROM.Enabled = False
-    CalibrateBtn.Enabled = False
-    cmdReadBtn.Enabled = False
-    gbx2.Enabled = False
-    btnWriteRegisters.Enabled = False
-    btnProdXGA.Enabled = False
-    btnReadEEPROM.Enabled = False
-    A2DReadbtn.Enabled = False
-    btnSetSystemGamma.Enabled = False
+    Private Sub DisableBtns()
+        'disable most of the  buttons
+        btnReadRegisters.Enabled = False
+        btnWriteRegisters.Enabled = False
+        ' Of the product buttons, only DSVGA and XGA are disabled here. WUXGA, SXGA, SXGA096, 3D, VGA
+        ' and Rev2 stay clickable during a transfer.
+        btnProdDSVGA.Enabled = False
+        btnReadEEPROM.Enabled = False
+        CalibrateBtn.Enabled = False
+        cmdReadBtn.Enabled = False
+        gbx2.Enabled = False
+        btnWriteRegisters.Enabled = False
+        btnProdXGA.Enabled = False
+        btnReadEEPROM.Enabled = False
+        A2DReadbtn.Enabled = False
+        btnSetSystemGamma.Enabled = False
 
-    btnUpdateLUT.Enabled = False
-    LoadDefaultGamma.Enabled = False
-    btnReadBRT.Enabled = False
-    btnOpenFile.Enabled = False
-    btnWriteFile.Enabled = False
-    btnVGNRead.Enabled = False
-    btnUpdateLUT.Enabled = False
-    btnGammaRead.Enabled = False
-    btnGammaWrite.Enabled = False
-    btnSetSystemGamma.Enabled = False
-    btnFPGARead.Enabled = False
-    btnFPGAWrite.Enabled = False
-    btnGammaRead.Enabled = False
-    btnUpdateLUT.Enabled = False
-    scrlBRT1.Enabled = False
-    scrlBRT2.Enabled = False
-  End Sub
+        btnUpdateLUT.Enabled = False
+        LoadDefaultGamma.Enabled = False
+        btnReadBRT.Enabled = False
+        btnOpenFile.Enabled = False
+        btnWriteFile.Enabled = False
+        btnVGNRead.Enabled = False
+        btnUpdateLUT.Enabled = False
+        btnGammaRead.Enabled = False
+        btnGammaWrite.Enabled = False
+        btnSetSystemGamma.Enabled = False
+        btnFPGARead.Enabled = False
+        btnFPGAWrite.Enabled = False
+        btnGammaRead.Enabled = False
+        btnUpdateLUT.Enabled = False
+        scrlBRT1.Enabled = False
+        scrlBRT2.Enabled = False
+    End Sub
 
-  'Force to enable buttons if in dead state
-  Private Sub btnForceEnableBtns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-    EnableBtns()
-  End Sub
+    'Force to enable buttons if in dead state
+    Private Sub btnForceEnableBtns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        EnableBtns()
+    End Sub
 
-  'This  Function return boolean to check if product selected.
-  Private Function IsProductSelected() As Boolean
-    ' With the VB string "=" operator, Nothing also compares equal to "", so an unset DUT also
-    ' counts as no product.
-    IF (DUT = "") THEN
-      MessageBox.Show("Select Product to be Tested.")
-      RETURN FALSE
-    END IF
+    'This  Function return boolean to check if product selected.
+    Private Function IsProductSelected() As Boolean
+        ' With the VB string "=" operator, Nothing also compares equal to "", so an unset DUT also
+        ' counts as no product.
+        If (DUT = "") Then
+            MessageBox.Show("Select Product to be Tested.")
+            Return False
+        End If
 
-    RETURN TRUE
-  END FUNCTION
+        Return True
+    End Function
 
-  PRIVATE SUB btnDefaults_Click(ByVal sender AS System.Object, ByVal e AS System.EventArgs)
-    IF (IsProductSelected() = FALSE) THEN EXIT SUB
-    SetDefaultRegisterValues(DUT)
-    DIM i AS INTEGER
-    FOR i = 0 TO DUTRegistersCount
-      txtBoxArray(i).Text = DefaultRegs(i)
-      Application.DoEvents()
-    NEXT i
+    Private Sub btnDefaults_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If (IsProductSelected() = False) Then Exit Sub
+        SetDefaultRegisterValues(DUT)
+        Dim i As Integer
+        For i = 0 To DUTRegistersCount
+            txtBoxArray(i).Text = DefaultRegs(i)
+            Application.DoEvents()
+        Next i
 
-  End Sub
+    End Sub
 
-  PRIVATE SUB btnFinish_Click(ByVal sender AS System.Object, ByVal e AS System.EventArgs)
-    IF IsProductSelected() = FALSE THEN EXIT SUB
-    DisableBtns()
-    txtNumSerial.Text = ""
-    EnableBtns()
-  End Sub
+    Private Sub btnFinish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If IsProductSelected() = False Then Exit Sub
+        DisableBtns()
+        txtNumSerial.Text = ""
+        EnableBtns()
+    End Sub
 
-  PRIVATE SUB SetupRegNames()
-    IF IsProductSelected() = FALSE THEN EXIT SUB
-    DIM regcnt AS INTEGER
-    FOR regcnt = 0 TO DUTRegistersCount
-      ' &= appends to the current label text, so ClearRegisterNames in SetupProduct must run
-      ' first.
-      lblArray(regcnt).Text &= DefaultRegNames(regcnt)
-      Application.DoEvents()
-    NEXT regcnt
-  END SUB
+    Private Sub SetupRegNames()
+        If IsProductSelected() = False Then Exit Sub
+        Dim regcnt As Integer
+        For regcnt = 0 To DUTRegistersCount
+            ' &= appends to the current label text, so ClearRegisterNames in SetupProduct must run
+            ' first.
+            lblArray(regcnt).Text &= DefaultRegNames(regcnt)
+            Application.DoEvents()
+        Next regcnt
+    End Sub
 
-  PRIVATE SUB tmr100ms_Tick(ByVal sender AS System.Object, ByVal e AS System.EventArgs) HANDLES tmr100ms.Tick
-    ' Stops counting at 1000, so the counter stays bounded while idle. Every wait loop resets it
-    ' to 0 before use.
-    IF (_100msCounter < 1000) THEN
-      _100msCounter += 1
-      Application.DoEvents()
-    END IF
-  END SUB
+    Private Sub tmr100ms_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmr100ms.Tick
+        ' Stops counting at 1000, so the counter stays bounded while idle. Every wait loop resets it
+        ' to 0 before use.
+        If (_100msCounter < 1000) Then
+            _100msCounter += 1
+            Application.DoEvents()
+        End If
+    End Sub
 
 
 End Class
