@@ -10,7 +10,6 @@ Partial Public Class frmMain
         Dim j As Integer
         Dim AddrStr As String
         Dim X As String
-        Dim AddrByte As Byte
         Dim x1(1) As Byte
         Dim p As Integer
         Dim lon As Byte
@@ -68,17 +67,16 @@ Partial Public Class frmMain
                         ' For example, i = &H1C0 (448) gives msb = 1 and lsb = 448 - 256 = 192
                         ' (&HC0).
                         msb = CByte(Fix(i / 256))
-                        AddrByte = CByte(i - (msb * 256))
-                        lsb = AddrByte
+                        lsb = CByte(i - (msb * 256))
                     Else
                         lsb = CByte(i)
                     End If
                     ' The header is four bytes: the long-address flag, the address MSB, the
                     ' address LSB and the byte count.
-                    x2(0) = CByte(lon)      'long address bit - if needed
-                    x2(1) = CByte(msb)      'MSB of address
-                    x2(2) = CByte(lsb)      'LSB of address 
-                    x2(3) = CByte(64)       'number of bytes to write
+                    x2(0) = lon      'long address bit - if needed
+                    x2(1) = msb      'MSB of address
+                    x2(2) = lsb      'LSB of address 
+                    x2(3) = 64       'number of bytes to write
 
                     SerialPort1.Write(x2, 0, 4) 'write in the address and byte count (4 bytes)
 
@@ -113,7 +111,7 @@ Partial Public Class frmMain
                 End With
             End If
 
-            p += -1
+            p -= 1
 
         Next i
     End Sub
@@ -240,7 +238,6 @@ Partial Public Class frmMain
 
             ' A line without a leading ':' aborts the whole load.
             If LSet(theline, 1) = ":" Then                'find the delimiters
-                Dim besave As String = theline
                 theline = Strings.Mid(theline, 2)         'remove start char
                 reclen = Hex2Dec(LSet(theline, 2))        'get the length field
                 theline = Strings.Mid(theline, 3) 'remove the length field
@@ -316,7 +313,7 @@ datahandler:
         ' are not written.
         For i = 0 To DUTRegistersCount - 1 'No need to write the read only registers
 
-            WriteRegister(i, Hex2Dec((txtBoxArray(i).Text)))
+            WriteRegister(i, Hex2Dec(txtBoxArray(i).Text))
 
         Next
 
@@ -359,7 +356,7 @@ datahandler:
         txtBoxArray(19).Text = "10"
 
         For i = 0 To DUTRegistersCount - 1 'No need to write the read only registers
-            WriteRegister(i, Hex2Dec((txtBoxArray(i).Text)))
+            WriteRegister(i, Hex2Dec(txtBoxArray(i).Text))
 
         Next
 

@@ -338,7 +338,6 @@ Partial Public Class frmMain
     Private Sub btnFlip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim strArray() As String
         Dim n As Integer
-        Dim i As Integer
 
         If IsProductSelected() = 0 Then Exit Sub
         DisableBtns()
@@ -430,7 +429,6 @@ Partial Public Class frmMain
 
 
     Private Sub btnOpenDefaultsFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpenFile.Click
-        Dim p1 As String
         Dim i As Integer
         Dim p3() As String 'array
         Dim FileName As String
@@ -445,11 +443,10 @@ Partial Public Class frmMain
         Else
             s = ""
             OpenDefaultsFile(FileName, s)
-            p1 = s
             ' The file is saved with CrLf, so splitting on Cr leaves a leading Lf on each piece,
             ' which Trim removes. The file must hold at least DUTRegistersCount + 1 lines, or
             ' p3(i) is out of range.
-            p3 = p1.Split(ControlChars.Cr)
+            p3 = s.Split(ControlChars.Cr)
 
             ' DUTRegistersCount is the last index, not a count. Boxes 0 to DUTRegistersCount
             ' inclusive are filled.
@@ -565,11 +562,9 @@ Partial Public Class frmMain
         Dim tempb As Boolean
         Dim tempd As Boolean
         Dim temphm As String
-        Dim I As Long
         Dim addr As Long
         Dim countr As Integer
         Dim temp2 As String
-        Dim temp As Byte
         Dim numbers(1) As Byte
         Dim x As Byte
         Dim ah As Byte
@@ -614,8 +609,7 @@ Partial Public Class frmMain
                     Else
                         If addr > 255 Then
                             ah = CByte(Fix(addr / 256))
-                            temp = CByte(addr - ah * 256)
-                            al = temp
+                            al = CByte(addr - ah * 256)
                         Else
                             al = CByte(addr)
                         End If

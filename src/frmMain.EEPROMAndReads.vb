@@ -372,7 +372,6 @@ Partial Public Class frmMain
         Dim values(1) As Char
         Dim WriteBuffer(9) As Byte
         Dim string1 As String
-        Dim val As Object
 
         WriteBuffer(0) = &H43
         WriteBuffer(1) = &H57
@@ -398,9 +397,8 @@ Partial Public Class frmMain
         ' Offset 9 is the fourth byte, while the register reads use offset 6.
         values = RxString.ToCharArray(9, 2)
         string1 = New String(values)
-        val = string1
         SerialTransmissionFlag = False
-        Return val
+        Return string1
     End Function
     Private Sub btnReadRegisters_Click(sender As System.Object, e As System.EventArgs) Handles btnReadRegisters.Click
 
@@ -586,7 +584,7 @@ Partial Public Class frmMain
         ExpectedByteCount = 7
         Dim values(1) As Char
         Dim WriteBuffer(9) As Byte
-        Dim string1, val As String
+        Dim string1 As String
 
         WriteBuffer(0) = &H43
         WriteBuffer(1) = &H52
@@ -610,10 +608,9 @@ Partial Public Class frmMain
         ' Takes the third reply byte as two hex characters.
         values = RxString.ToCharArray(6, 2)
         string1 = New String(values)
-        val = string1
         SerialTransmissionFlag = False
 
-        Return val
+        Return string1
 
     End Function
 
@@ -632,7 +629,7 @@ Partial Public Class frmMain
         ExpectedByteCount = 7
         Dim values(1) As Char
         Dim WriteBuffer(9) As Byte
-        Dim string1, val As String
+        Dim string1 As String
 
         WriteBuffer(0) = &H43
         WriteBuffer(1) = &H52
@@ -655,10 +652,9 @@ Partial Public Class frmMain
         Loop
         values = RxString.ToCharArray(6, 2)
         string1 = New String(values)
-        val = string1
         SerialTransmissionFlag = False
 
-        Return val
+        Return string1
 
     End Function
 
@@ -674,7 +670,7 @@ Partial Public Class frmMain
         ExpectedByteCount = 7
         Dim values(1) As Char
         Dim WriteBuffer(9) As Byte
-        Dim string1, val As String
+        Dim string1 As String
 
         If SerialPort1.IsOpen = False Then SerialPort1.Open()
         WriteBuffer(0) = &H43
@@ -698,10 +694,9 @@ Partial Public Class frmMain
         Loop
         values = RxString.ToCharArray(6, 2)
         string1 = New String(values)
-        val = string1
         SerialTransmissionFlag = False
 
-        Return val
+        Return string1
 
     End Function
 
@@ -850,7 +845,7 @@ Partial Public Class frmMain
         If SerialPort1.IsOpen = False Then SerialPort1.Open()
         Dim values(1) As Char
         Dim WriteBuffer(9) As Byte
-        Dim string1, val As String
+        Dim string1 As String
 
         WriteBuffer(0) = &H43
         WriteBuffer(1) = &H52
@@ -873,9 +868,8 @@ Partial Public Class frmMain
         Loop
         values = RxString.ToCharArray(6, 2)
         string1 = New String(values)
-        val = string1
         SerialTransmissionFlag = False
-        Return val
+        Return string1
 
     End Function
 
@@ -895,7 +889,7 @@ Partial Public Class frmMain
         ExpectedByteCount = 3 'for OLED SXGA
         Dim values(1) As Char
         Dim WriteBuffer(1) As Byte
-        Dim string1, val As String
+        Dim string1 As String
 
         WriteBuffer(0) = &H65
         SerialPort1.Write(WriteBuffer, 0, 1)
@@ -923,9 +917,8 @@ Partial Public Class frmMain
         ' Offset 0, because this reply starts with the value itself.
         values = RxString.ToCharArray(0, 2)
         string1 = New String(values)
-        val = string1
         SerialTransmissionFlag = False
-        Return val
+        Return string1
 
     End Function
 

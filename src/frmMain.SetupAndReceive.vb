@@ -44,14 +44,13 @@ Partial Public Class frmMain
     Private Function GetUserName() As String
         Dim sBuffer As String
         Dim lSize As Integer
-        Dim KK As Integer
         ' The API writes the name into this 50-character buffer and ends it with a null character.
         ' The name is cut off at that null.
-        sBuffer = New String(CChar(" "), 50)
+        sBuffer = New String(" "c, 50)
         lSize = 50
         ' With these arguments, the call resolves to the advapi32 declaration, not to this
         ' function.
-        KK = GetUserName(sBuffer, lSize)
+        GetUserName(sBuffer, lSize)
         GetUserName = sBuffer.Substring(0, sBuffer.IndexOf(CChar(vbNullChar)))
     End Function
     Private Sub PollAvailableSerialPorts()
@@ -317,8 +316,8 @@ Partial Public Class frmMain
                 Return CheckSerialResponseTime()
             End If
         End While
-        Dim TempCharArray As Char() = New Char(1) {}
-        Dim TempCharArray2 As Char() = New Char(1) {}
+        Dim TempCharArray As Char()
+        Dim TempCharArray2 As Char()
         Dim RegContentHiByte As String
         Dim RegContentLoByte As String
         Dim RegContent As String
@@ -330,7 +329,7 @@ Partial Public Class frmMain
         TempCharArray2 = RxString.ToCharArray(9, 2)
         RegContentHiByte = New String(TempCharArray)
         RegContentLoByte = New String(TempCharArray2)
-        RegContent = CInt(Hex2Dec(RegContentLoByte) + Hex2Dec(RegContentHiByte) * 256)
+        RegContent = Hex2Dec(RegContentLoByte) + Hex2Dec(RegContentHiByte) * 256
         SerialTransmissionFlag = False
         Return (RegContent)
     End Function
@@ -356,7 +355,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ReceivedByte(ByVal text As String)
-        Me.rtbReceived.Text = text.ToString
+        Me.rtbReceived.Text = text
     End Sub
     ' Thread-safe delegate ....
     Private Delegate Sub SetTextCallback(ByVal [text] As String)
@@ -401,7 +400,7 @@ Partial Public Class frmMain
         SerialPort1.DiscardOutBuffer()
 
         DisableBtns() : gbx2.Enabled = True
-        Dim Verify As Char, EmptyFlag As Boolean
+        Dim Verify As Char
         Dim result As String
         Dim i As Integer
         i = 0

@@ -654,7 +654,7 @@ Partial Public Class frmMain
         SerialBuff(0) = 67 ' C
         SerialBuff(1) = 85 ' U
         SerialBuff(2) = 70 ' F
-        SerialBuff(3) = CType(0, Byte)
+        SerialBuff(3) = 0
         SerialBuff(4) = 0
         SerialBuff(5) = 0
         SerialBuff(6) = 0
