@@ -9,19 +9,19 @@ Partial Public Class frmMain
         Dim i As Long
         Dim j As Integer
         Dim AddrStr As String
-        Dim X As String
-        Dim x1(1) As Byte
+        Dim Reply As String
+        Dim DataByte(1) As Byte
         Dim p As Integer
         Dim lon As Byte
         Dim msb As Byte
         Dim lsb As Byte
-        Dim x2(3) As Byte
+        Dim Header(3) As Byte
 
         '' HERE WE LOADING THE PROGRAM
         MEM_START = &HC0
         MEM_END = &H17FFF
 
-        X = vbNullString
+        Reply = vbNullString
         SerialPort1.DiscardInBuffer()       'clear in buffer
 
         lon = 0
@@ -46,8 +46,8 @@ Partial Public Class frmMain
                 With SerialPort1
                     SerialPort1.DiscardOutBuffer()
                     System.Threading.Thread.Sleep(60)
-                    X = vbNullString 'clear return string
-                    x1(0) = 0
+                    Reply = vbNullString 'clear return string
+                    DataByte(0) = 0
                     AddrStr = Hex(i)
                     Do While Len(AddrStr) < 6
                         AddrStr = "0" & AddrStr
@@ -73,20 +73,20 @@ Partial Public Class frmMain
                     End If
                     ' The header is four bytes: the long-address flag, the address MSB, the
                     ' address LSB and the byte count.
-                    x2(0) = lon      'long address bit - if needed
-                    x2(1) = msb      'MSB of address
-                    x2(2) = lsb      'LSB of address 
-                    x2(3) = 64       'number of bytes to write
+                    Header(0) = lon      'long address bit - if needed
+                    Header(1) = msb      'MSB of address
+                    Header(2) = lsb      'LSB of address 
+                    Header(3) = 64       'number of bytes to write
 
-                    SerialPort1.Write(x2, 0, 4) 'write in the address and byte count (4 bytes)
+                    SerialPort1.Write(Header, 0, 4) 'write in the address and byte count (4 bytes)
 
                     ' Only these pauses separate the header, the data and the reply, since no
                     ' other framing is sent.
                     System.Threading.Thread.Sleep(160)
                     Msgs.Text = "Loading NEW code at Address: " + AddrStr + vbCrLf
                     For j = 0 To 63         '  the 64 bytes that the header announces
-                        x1(0) = mem(CInt(i + j))
-                        SerialPort1.Write(x1, 0, 1)
+                        DataByte(0) = mem(CInt(i + j))
+                        SerialPort1.Write(DataByte, 0, 1)
                     Next j
                     System.Windows.Forms.Application.DoEvents()
                     System.Threading.Thread.Sleep(60)
@@ -94,13 +94,13 @@ Partial Public Class frmMain
                     ' ticks without one, the programming ends. Only a reply starting with K or N
                     ' is reported.
                     _100msCounter = 0
-                    Do While X = ""
+                    Do While Reply = ""
                         If _100msCounter > 35 Then Exit Sub
                         System.Windows.Forms.Application.DoEvents()
-                        X = SerialPort1.ReadExisting()
-                        If InStr(X, "K") = 1 Then
+                        Reply = SerialPort1.ReadExisting()
+                        If InStr(Reply, "K") = 1 Then
                             Msgs.Text = Msgs.Text + "   Write OK"
-                        ElseIf InStr(X, "N") = 1 Then
+                        ElseIf InStr(Reply, "N") = 1 Then
                             Msgs.Text = Msgs.Text & "Write Failed" + vbCrLf
                         Else
                             ' live while ok and failed are not in incomming data.
@@ -137,12 +137,12 @@ Partial Public Class frmMain
             LoadHexFile(OpenFileDialog1.FileName)
             'load the selected file to mem array
         End With
-        ' The port must be open before btnConnect, which writes to it straight away.
+        ' The port must be open before ConnectToBootloader, which writes to it straight away.
         If SerialPort1.IsOpen = False Then
             SerialPort1.Open()
         End If
 
-        ok_conn = btnConnect()
+        ok_conn = ConnectToBootloader()
         Application.DoEvents()
 
         If ok_conn = False Then
@@ -160,7 +160,7 @@ Partial Public Class frmMain
     ''' Sends "E" up to 20 times. Each try polls up to 20 times at about 60 ms, so giving up takes
     ''' about 25 s. Any reply containing "A" counts as connected. On failure the port is closed.
     ''' </summary>
-    Private Function btnConnect() As Boolean
+    Private Function ConnectToBootloader() As Boolean
         Dim ToRsp() As Byte
         Dim RxBuff() As Byte
         Dim RxStr As String = ""
@@ -171,7 +171,7 @@ Partial Public Class frmMain
 
         ReDim ToRsp(1), RxBuff(1)
         With SerialPort1
-            btnConnect = False
+            ConnectToBootloader = False
             For i = 1 To 20
                 Application.DoEvents()
                 SerialPort1.Write("E")     'Send Echo to see if board is there
@@ -195,17 +195,17 @@ Partial Public Class frmMain
                 index = InStr(RxStr, "A")
                 If index > 0 Then
                     done = True
-                    btnConnect = True
+                    ConnectToBootloader = True
                     Exit For
                 End If
             Next i
             If done = False Then
                 SerialPort1.Close()
                 Msgs.Text = Msgs.Text + "Not Connected"
-                btnConnect = False
+                ConnectToBootloader = False
             Else
                 Msgs.Text = Msgs.Text + "Connected" + vbCrLf
-                btnConnect = True
+                ConnectToBootloader = True
             End If
 
         End With
@@ -346,13 +346,13 @@ datahandler:
         Next
         txtSoftMesg.Text = "Calculating Temperature Offset Value." + vbCrLf
         ' Register 18 expects two hex digits, so one digit is padded with a leading zero.
-        Dim X As String = Hex(CInt(calculatedTempOffset))
+        Dim OffsetHex As String = Hex(CInt(calculatedTempOffset))
 
-        If Len(X) = 1 Then
-            X = "0" + X
+        If Len(OffsetHex) = 1 Then
+            OffsetHex = "0" + OffsetHex
         End If
 
-        txtBoxArray(18).Text = X
+        txtBoxArray(18).Text = OffsetHex
         txtBoxArray(19).Text = "10"
 
         For i = 0 To DUTRegistersCount - 1 'No need to write the read only registers

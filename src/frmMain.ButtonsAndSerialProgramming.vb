@@ -572,7 +572,7 @@ Partial Public Class frmMain
         Dim BlockData(3) As Byte 'holds block address and data to write
         If SerialPort1.IsOpen = False Then SerialPort1.Open()
         ' Reading is allowed only when the bootloader answers the connect request.
-        tempb = btnConnect()
+        tempb = ConnectToBootloader()
         Application.DoEvents()
         If tempb = False Then
             MsgBox("You must be connected to the bootloader first")

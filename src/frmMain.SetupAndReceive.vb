@@ -6,7 +6,7 @@ Imports VGA_SW.modDefaultRegisters
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private Sub frmMain_unLoad(ByVal sender As Object, ByVal e As EventArgs) Handles Me.FormClosed
+    Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.FormClosed
         End
     End Sub
     ''' <summary>
@@ -256,26 +256,26 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub btnVGNRead_Click_1(ByVal sender As Object, ByVal e As EventArgs) Handles btnVGNRead.Click
+    Private Sub btnVGNRead_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnVGNRead.Click
         If IsProductSelected() = False Then Exit Sub
         DisableBtns()
         If SerialPort1.IsOpen = False Then SerialPort1.Open()
-        Dim Funcion As String
+        Dim Reply As String
         txtBoxVGNArray(0).Text = "0"
 
-        Funcion = WriteRegister(&HA, 0) 'VGN OFF DURING READ
+        Reply = WriteRegister(&HA, 0) 'VGN OFF DURING READ
         ' For each index, register 0A is written with that index, then the VGN value is read back.
         ' On index 0 the value is read twice and only the second result is kept.
         For i = 0 To 7
-            Funcion = WriteRegister(&HA, i)
+            Reply = WriteRegister(&HA, i)
             ' This gives the device 30 ms between the write and the read.
             Thread.Sleep(30)
             Application.DoEvents()
             If (i = 0) Then
-                Funcion = ReadVGNRegister(i)
+                Reply = ReadVGNRegister(i)
             End If
-            Funcion = ReadVGNRegister(i)
-            txtBoxVGNArray(i).Text = Val(Funcion)
+            Reply = ReadVGNRegister(i)
+            txtBoxVGNArray(i).Text = Val(Reply)
             Thread.Sleep(1)
             Application.DoEvents()
         Next
